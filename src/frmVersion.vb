@@ -1,0 +1,14 @@
+''' <summary>
+''' バージョン情報画面
+''' </summary>
+Public Class frmVersion
+
+    Private Sub frmVersion_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        lblApplicationName.Text = My.Resources.FormParts.APPLICATION_NAME
+        lblVersion.Text = "Version " & My.Application.Info.Version.ToString()
+    End Sub
+
+    Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
+        Me.Close()
+    End Sub
+End Class
