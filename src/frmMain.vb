@@ -87,6 +87,9 @@ Public Class frmMain
 
             ' 個人設定データの読み出し
             readConfig()
+            ' Mono gives the first focus to rdoFile, and a radio button that gets the focus is
+            ' checked; the focus starts on [抽出] so the restored mode stays.
+            ActiveControl = btnExtract
 
             ' This list is created last. Any failure above leaves it Nothing, which Activated and
             ' FormClosed check for.
