@@ -59,3 +59,12 @@ Public Class ModalWatcher
         glbTimer.Dispose()
     End Sub
 End Class
+
+''' <summary>Raises a control's event as Windows Forms does, through its protected On method.</summary>
+Public Module Events
+    Public Sub Raise(ByVal target As Object, ByVal onMethod As String, ByVal args As EventArgs)
+        Dim method As MethodInfo = target.GetType().GetMethods(BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).
+            First(Function(m) m.Name = onMethod AndAlso m.GetParameters().Length = 1 AndAlso m.GetParameters()(0).ParameterType.IsInstanceOfType(args))
+        method.Invoke(target, {args})
+    End Sub
+End Module
