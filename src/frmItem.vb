@@ -218,7 +218,7 @@ Public Class frmItem
             End If
             ' Clipboard.GetDataObject can return Nothing, and any resulting exception is reported
             ' by the Catch below.
-            Dim clipText As String = Clipboard.GetDataObject().GetData(DataFormats.Text)
+            Dim clipText As String = Clipboard.GetDataObject().GetData(DataFormats.UnicodeText)
             If (clipText Is Nothing) Then
                 Me.mnuitemPaste.Enabled = False
             Else
@@ -303,7 +303,7 @@ Public Class frmItem
     Private Sub mnuitemPaste_Click(ByVal sender As System.Object, _
                                    ByVal e As System.EventArgs) Handles mnuitemPaste.Click
         Try
-            Dim clipText As String = Clipboard.GetDataObject().GetData(DataFormats.Text)
+            Dim clipText As String = Clipboard.GetDataObject().GetData(DataFormats.UnicodeText)
             If (clipText Is Nothing) Then
                 Return
             End If

@@ -12,6 +12,8 @@ Public Class ModalWatcher
 
     Public ReadOnly Messages As New List(Of String)
     Public ReadOnly Answers As New Queue(Of DialogResult)
+    ''' <summary>What the next open or save file dialog is given; Nothing cancels it.</summary>
+    Public FileName As String
     Private ReadOnly glbHandlers As New List(Of KeyValuePair(Of Type, Action(Of Form)))
     Private ReadOnly glbHandled As New HashSet(Of Form)
     Private ReadOnly glbTimer As New Timer With {.Interval = 50}
@@ -32,6 +34,16 @@ Public Class ModalWatcher
                 glbHandled.Add(openForm)
                 Messages.Add(CStr(openForm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(openForm)))
                 openForm.DialogResult = If(Answers.Count > 0, Answers.Dequeue(), DialogResult.OK)
+                Continue For
+            End If
+            If openForm.GetType().Name = "DialogForm" Then
+                glbHandled.Add(openForm)
+                If FileName Is Nothing Then
+                    openForm.DialogResult = DialogResult.Cancel
+                Else
+                    openForm.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = FileName
+                    openForm.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+                End If
                 Continue For
             End If
             For Each handler In glbHandlers.ToList()

@@ -13,7 +13,7 @@ dotnet build "$root/tests/TablesSearch.Tests.vbproj" -nologo -v q
 cd "$root/tests/bin/Debug/net48"
 rm -f PELRELIX_TablesSearch_PersonalConfig.xml results.xml
 status=0
-MONO_IOMAP=all LANG=ja_JP.UTF-8 mono xunit.console.exe TablesSearch.Tests.dll -noshadow -parallel none -xml results.xml || status=$?
+MONO_IOMAP=all LANG=ja_JP.UTF-8 timeout 1200 mono xunit.console.exe TablesSearch.Tests.dll -noshadow -parallel none -xml results.xml || status=$?
 python3 - <<'PY'
 import xml.etree.ElementTree as ET
 a = ET.parse('results.xml').getroot().find('assembly')

@@ -13,6 +13,7 @@ Public Module TSqlTranslator
     Private ReadOnly SpPkeys As New Regex("^\s*EXEC\s+sp_pkeys\s+@table_name\s*=\s*" & LITERAL & "\s*$", RegexOptions.IgnoreCase)
     Private ReadOnly SpColumns As New Regex("^\s*EXEC\s+sp_columns\s+@table_name\s*=\s*" & LITERAL & "\s*$", RegexOptions.IgnoreCase)
     Private ReadOnly PartitionStats As New Regex("\bFROM\s+sys\.dm_db_partition_stats\s+WHERE\s+OBJECT_NAME\(object_id\)\s*=\s*" & LITERAL, RegexOptions.IgnoreCase)
+    Private ReadOnly OrderByAt As New Regex("\GORDER\s+BY\s", RegexOptions.IgnoreCase)
     Private ReadOnly TopClause As New Regex("^\s*SELECT\s+TOP\s+(\d+)\s+", RegexOptions.IgnoreCase)
 
     Private ReadOnly Rewrites As KeyValuePair(Of Regex, String)() = {
@@ -91,7 +92,42 @@ Public Module TSqlTranslator
             End If
         End While
         result.Append(RewriteCode(code.ToString()))
-        Return result.ToString() & limit
+        Return NullsAsSqlServer(result.ToString()) & limit
+    End Function
+
+    ''' <summary>
+    ''' SQL Server sorts NULL below every value, PostgreSQL above: each item of the outermost
+    ''' ORDER BY gets NULLS FIRST, or NULLS LAST when it is DESC.
+    ''' </summary>
+    Private Function NullsAsSqlServer(ByVal sql As String) As String
+        Dim depth As Integer = 0
+        Dim quote As Char = Nothing
+        Dim orderBy As Integer = -1
+        Dim commas As New List(Of Integer)
+        For ii As Integer = 0 To sql.Length - 1
+            Dim c As Char = sql(ii)
+            If quote <> Nothing Then
+                If c = quote Then quote = Nothing
+            ElseIf c = "'"c OrElse c = """"c Then
+                quote = c
+            ElseIf c = "("c Then
+                depth += 1
+            ElseIf c = ")"c Then
+                depth -= 1
+            ElseIf depth = 0 AndAlso c = ","c Then
+                commas.Add(ii)
+            ElseIf depth = 0 AndAlso (ii = 0 OrElse Not Char.IsLetterOrDigit(sql(ii - 1))) AndAlso OrderByAt.IsMatch(sql, ii) Then
+                orderBy = ii
+                commas.Clear()
+            End If
+        Next
+        If orderBy < 0 Then Return sql
+        commas.Add(sql.Length)
+        For ii As Integer = commas.Count - 1 To 0 Step -1
+            Dim item As String = sql.Substring(0, commas(ii)).TrimEnd()
+            sql = sql.Insert(commas(ii), If(item.EndsWith(" DESC", StringComparison.OrdinalIgnoreCase), " NULLS LAST", " NULLS FIRST"))
+        Next
+        Return sql
     End Function
 
     Private Function RewriteCode(ByVal code As String) As String
