@@ -274,12 +274,12 @@ Partial Public Class frmList
 
                         dataList = CellDataDictionary.Item(strName)
                         If dataList IsNot Nothing AndAlso dataList.Count > 0 AndAlso _
-                                                    grdNarrowData.Rows.Count < dataList.Count Then
+                                                    grdNarrowData.Rows.Count <= dataList.Count Then
 
                             ' Grows the grid to one more row than there are values. With 1 row and
                             ' 3 values, rows are added until there are 4; the values fill rows 0
                             ' to 2 and row 3 stays blank. No rows are added when the grid already
-                            ' has at least as many rows as this column has values.
+                            ' has more rows than this column has values.
                             While grdNarrowData.Rows.Count <= dataList.Count
                                 grdNarrowData.Rows.Add()
                             End While

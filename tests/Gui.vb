@@ -49,7 +49,10 @@ Public Class ModalWatcher
             For Each handler In glbHandlers.ToList()
                 If handler.Key.IsInstanceOfType(openForm) Then
                     glbHandled.Add(openForm)
-                    handler.Value.Invoke(openForm)
+                    ' Posted, so the handler runs after this tick and its own modal boxes are answered too.
+                    Dim target As Form = openForm
+                    Dim action As Action(Of Form) = handler.Value
+                    target.BeginInvoke(New MethodInvoker(Sub() action(target)))
                     Exit For
                 End If
             Next
