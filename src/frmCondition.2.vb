@@ -610,8 +610,9 @@ Partial Public Class frmCondition
             End If
 
             ' The right part is one mark character followed by the number, so a mark followed by
-            ' "20" gives rightNum 20. The NULL mark is compared with the whole right part instead.
-            If Not labelRight = My.Resources.FormParts.MARK_NULL And labelRight.Length > 1 Then
+            ' "20" gives rightNum 20. The equal and NULL marks are compared with the whole right
+            ' part instead.
+            If Not labelRight = My.Resources.FormParts.MARK_EQ & My.Resources.FormParts.MARK_NULL And labelRight.Length > 1 Then
                 Try
                     rightNum = Integer.Parse(labelRight.Substring(1))
                 Catch ex As Exception
@@ -619,7 +620,7 @@ Partial Public Class frmCondition
                 End Try
             End If
 
-            If labelRight = My.Resources.FormParts.MARK_NULL Then
+            If labelRight = My.Resources.FormParts.MARK_EQ & My.Resources.FormParts.MARK_NULL Then
                 rdoNumericNULL.Checked = True
             Else
                 ' 範囲指定の場合

@@ -161,7 +161,7 @@ Partial Public Class frmCondition
                 ' NULL is tested first, then range (text on both sides), then the single
                 ' operators. A range label also starts with a mark after "]", so the range test
                 ' must come before the operator tests.
-                If systemTimePart = My.Resources.FormParts.MARK_NULL Then
+                If systemTimePart = My.Resources.FormParts.MARK_EQ & My.Resources.FormParts.MARK_NULL Then
                     rdoDateNULL.Checked = True
                 ElseIf manuallyPart <> "" AndAlso systemTimePart <> "" Then
                     rdoDateRange.Checked = True

@@ -556,10 +556,9 @@ Partial Public Class frmCondition
                     Exit Function
                 End If
 
-                ' Split receives a single character here, the carriage return taken from
-                ' vbNewLine. Each later piece can therefore start with a line feed, which the
-                ' removals below take out.
-                splitAgreement = txtAgreement.Text.Split(vbNewLine)
+                ' Lines end with CR LF, or with LF alone in Mono's text box, so both characters
+                ' split; the empty piece between CR and LF is skipped below.
+                splitAgreement = txtAgreement.Text.Split(ControlChars.Cr, ControlChars.Lf)
                 argLabel = "[" & argColumnName & "]" & My.Resources.FormParts.MARK_EQ & "'" & splitAgreement(0).Replace(vbNewLine, "") & "'"
                 If chkAgreementWildcard.Checked Then 'ワイルドカード検索の場合
                     argCondition = "(" & bAndTarget & " Like '" & splitAgreement(0).Replace(vbNewLine, "").Replace("*", "%").Replace("?", "_").Replace("'", "''") & "')"
@@ -599,7 +598,7 @@ Partial Public Class frmCondition
                     Exit Function
                 End If
 
-                splitDisagreement = txtDisagreement.Text.Split(vbNewLine)
+                splitDisagreement = txtDisagreement.Text.Split(ControlChars.Cr, ControlChars.Lf)
                 ' This label uses the combo box text, while the SQL uses argColumnName.
                 argLabel = "[" & cmbColumn.Text & "]" & My.Resources.FormParts.MARK_NE & "'" & splitDisagreement(0).Replace(vbNewLine, "") & "'"
                 If chkDisagreementWildcard.Checked Then 'ワイルドカード検索の場合
@@ -653,9 +652,9 @@ Partial Public Class frmCondition
 
             Dim strValue As String
 
-            ' Only labels built with "[col]" followed by MARK_NE are recognised. Any other label
+            ' Only labels built with "[col]" followed by MARK_EQ are recognised. Any other label
             ' leaves the radio buttons and the checkbox unchanged.
-            strValue = ConditionLabel.Replace("[" & argColumnName & "]" & My.Resources.FormParts.MARK_NE, "")
+            strValue = ConditionLabel.Replace("[" & argColumnName & "]" & My.Resources.FormParts.MARK_EQ, "")
 
             ' The remainder must equal one of the four mark combinations exactly. "or" here is the
             ' same literal joiner that the text labels use.

@@ -199,7 +199,7 @@ Public Class frmItem
 
     'コンテキストメニュー
     Private Sub mnuList_Opening(ByVal sender As Object, _
-                                ByVal e As System.ComponentModel.CancelEventArgs)
+                                ByVal e As System.ComponentModel.CancelEventArgs) Handles mnuList.Opening
         Try
             If (Me.grdList.SelectedCells.Count = 0) Then
                 Me.mnuitemCut.Enabled = False

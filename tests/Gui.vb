@@ -5,7 +5,7 @@ Imports System.Reflection
 ''' <summary>
 ''' Answers what the program shows modally while a test drives it: each message box is recorded
 ''' and answered (OK unless an answer is queued), and a handler runs once for each form of a given
-''' type that opens. A Windows Forms timer does it, so it also runs inside modal loops.
+''' type that opens, once. A Windows Forms timer does it, so it also runs inside modal loops.
 ''' </summary>
 Public Class ModalWatcher
     Implements IDisposable
@@ -49,6 +49,7 @@ Public Class ModalWatcher
             For Each handler In glbHandlers.ToList()
                 If handler.Key.IsInstanceOfType(openForm) Then
                     glbHandled.Add(openForm)
+                    glbHandlers.Remove(handler)
                     ' Posted, so the handler runs after this tick and its own modal boxes are answered too.
                     Dim target As Form = openForm
                     Dim action As Action(Of Form) = handler.Value

@@ -108,7 +108,7 @@ Public Class ListOutputTests
         program.Main.txtFileName.Text = definition
         program.Main.Close()
 
-        Using again As New ListWindowFixture
+        Using again As New ListWindowFixture(keepSettings:=True)
             again.Main.Show()
             Assert.True(again.Main.rdoFile.Checked)
             Assert.Equal(definition, again.Main.txtFileName.Text)

@@ -5,7 +5,9 @@ Public Class ListWindowFixture
     Public ReadOnly Watcher As New ModalWatcher
     Public ReadOnly Main As New frmMain
 
-    Public Sub New()
+    ''' <summary>Each test starts from no kept settings, unless it keeps those of the last run.</summary>
+    Public Sub New(Optional ByVal keepSettings As Boolean = False)
+        If Not keepSettings Then File.Delete(Path.Combine(Application.StartupPath, "PELRELIX_TablesSearch_PersonalConfig.xml"))
         mdlAppConfig.read(Path.Combine(Application.StartupPath, "TablesSearch_AppConfig.xml"))
     End Sub
 

@@ -95,7 +95,7 @@ Public Class MainWindowTests
                                       End Sub)
         main.Show()
         main.mnuitemVersion.PerformClick()
-        Assert.Equal(Texts.FormParts.APPLICATION_NAME & " Version 1.0.0.0", shown)
+        Assert.Equal(Texts.FormParts.APPLICATION_NAME & " Version " & Reflection.Assembly.GetEntryAssembly().GetName().Version.ToString(), shown)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -137,6 +137,7 @@ Public Class TagTests
         Assert.Equal(logged + 1, Db.LogCount(list.btnSave.Text))
 
         Dim before As Byte() = File.ReadAllBytes(saved)
+        program.Watcher.OnForm(Of frmSave)(Sub(dialog) dialog.btnOK.PerformClick())
         program.Watcher.Answers.Enqueue(DialogResult.No)
         list.rdoConditionOR.Checked = True
         list.btnSave.PerformClick()

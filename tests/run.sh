@@ -12,11 +12,13 @@ fi
 dotnet build "$root/tests/TablesSearch.Tests.vbproj" -nologo -v q
 cd "$root/tests/bin/Debug/net48"
 rm -f PELRELIX_TablesSearch_PersonalConfig.xml results.xml
-status=0
-MONO_IOMAP=all LANG=ja_JP.UTF-8 timeout 1200 mono xunit.console.exe TablesSearch.Tests.dll -noshadow -parallel none -xml results.xml || status=$?
+# Mono may crash while finalizing forms at exit, after the results are written, so the results
+# decide, not the runner's exit code.
+MONO_IOMAP=all LANG=ja_JP.UTF-8 timeout 1200 mono xunit.console.exe TablesSearch.Tests.dll -noshadow -noappdomain -parallel none -xml results.xml || true
 python3 - <<'PY'
-import xml.etree.ElementTree as ET
+import sys, xml.etree.ElementTree as ET
 a = ET.parse('results.xml').getroot().find('assembly')
-print(f"{int(a.get('passed'))} passed, {int(a.get('failed')) + int(a.get('errors', 0))} failed")
+failed = int(a.get('failed')) + int(a.get('errors', 0))
+print(f"{int(a.get('passed'))} passed, {failed} failed")
+sys.exit(1 if failed or int(a.get('total')) == 0 else 0)
 PY
-exit $status

@@ -13,7 +13,12 @@ read -r version cluster pgport status _ < <(pg_lsclusters -h | head -1)
 [ "$status" = online ] || pg_ctlcluster "$version" "$cluster" start
 
 if ! runuser -u postgres -- psql -p "$pgport" -tAc "SELECT 1 FROM pg_database WHERE datname = 'sales'" | grep -q 1; then
-    (cd "$here" && runuser -u postgres -- psql -p "$pgport" -q -f sample.sql)
+    # The postgres user reads the files from a copy it can reach.
+    copy=$(mktemp -d)
+    cp "$here/sample.sql" "$here/setup.sql" "$copy"
+    chmod -R a+rX "$copy"
+    (cd "$copy" && runuser -u postgres -- psql -p "$pgport" -q -f sample.sql)
+    rm -rf "$copy"
 fi
 
 if ! (exec 3<>"/dev/tcp/127.0.0.1/$port") 2>/dev/null; then
