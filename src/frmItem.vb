@@ -324,10 +324,10 @@ Public Class frmItem
                 Return
             End If
 
-            ' Lines are split on CR alone, and the LF left at the start of each later piece is
-            ' trimmed below. Text ending in a line break gives one extra piece: "a" CR LF "b" CR
-            ' LF splits into 3 pieces, so y + 3 must not exceed the row count.
-            Dim row As String() = clipText.Split(vbCr)
+            ' CR LF, and LF alone as in Mono's clipboard text, end a line. Text ending in a line
+            ' break gives one extra piece: "a" CR LF "b" CR LF splits into 3 pieces, so y + 3
+            ' must not exceed the row count.
+            Dim row As String() = clipText.Replace(vbCrLf, vbLf).Split(vbLf)
             If (y + row.Length > Me.grdList.Rows.Count) Then
                 MsgBox(My.Resources.Message.PASTE_RANGE_OVER, MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, My.Resources.FormParts.FORM_LIST_CAPTION)
                 Return

@@ -264,7 +264,8 @@ Partial Public Class frmList
             Dim startPasteRowIndex As Integer = Me.grdNarrowData.CurrentCell.RowIndex
             If clipBoad <> "" Then
                 '貼付データを配列へ
-                Dim allLine As String() = clipBoad.Split(ControlChars.CrLf)
+                ' A line ends with CR LF, or with LF alone in Mono's clipboard text.
+                Dim allLine As String() = clipBoad.Replace(vbCrLf, vbLf).Split(ControlChars.Lf)
 
                 If Me.grdNarrowData.AllowUserToAddRows = True Then
                     ' Rows.Count includes the new-row placeholder, and the loop runs from 0, so it

@@ -19,7 +19,7 @@ Public Class ListOutputTests
         Dim list As frmList = program.OpenList("customers")
         Narrow(list, "name", "region")
         Assert.Equal({"name", "region"}, list.grdNarrowData.Columns.Cast(Of DataGridViewColumn)().Select(Function(c) c.HeaderText))
-        Clipboard.SetText("佐藤食品" & vbTab & vbCrLf & " 鈴木物産 " & vbTab & "関西" & vbCrLf & "山田商店" & vbTab & "関西")
+        Clipboard.SetText("佐藤食品" & vbTab & vbLf & " 鈴木物産 " & vbTab & "関西" & vbCrLf & "山田商店" & vbTab & "関西")
         list.grdNarrowData.CurrentCell = list.grdNarrowData(0, 0)
         list.mnuitemNarrowPaste.PerformClick()
         Assert.Equal("山田商店", list.grdNarrowData(0, 2).Value)
