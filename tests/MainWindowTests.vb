@@ -2,12 +2,9 @@
 Public Class MainWindowTests
     Implements IDisposable
 
-    Private ReadOnly watcher As New ModalWatcher
-    Private ReadOnly main As New frmMain
-
-    Public Sub New()
-        mdlAppConfig.read(Path.Combine(Application.StartupPath, "TablesSearch_AppConfig.xml"))
-    End Sub
+    Private ReadOnly program As New ListWindowFixture
+    Private ReadOnly watcher As ModalWatcher = program.Watcher
+    Private ReadOnly main As frmMain = program.Main
 
     Private Sub ShowTable(ByVal database As Integer, ByVal table As String)
         main.Show()
@@ -99,11 +96,6 @@ Public Class MainWindowTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        For Each list In Application.OpenForms.OfType(Of frmList)().ToList()
-            list.Close()
-        Next
-        main.Close()
-        main.Dispose()
-        watcher.Dispose()
+        program.Dispose()
     End Sub
 End Class
