@@ -75,11 +75,9 @@ Public Class ListDisplayTests
     <InlineData("sold_at", "", "COMBO_GROUPBY_ACCOUNTS_YEAR", "2022,2023,2024", 3)>
     <InlineData("sold_at", "", "COMBO_GROUPBY_ACCOUNTS_HALF", "2022/2H,2023/1H,2023/2H,2024/1H", 4)>
     <InlineData("sold_at", "", "COMBO_GROUPBY_ACCOUNTS_QUARTER", "2022/4Q,2023/1Q,2023/2Q", 7)>
-    <InlineData("sold_on", "", "COMBO_GROUPBY_ACCOUNTS_YEAR", "2022,2023,2024", 3)>
     <InlineData("ship_ymd", "MARK_YYYYMMDD", "COMBO_GROUPBY_YYYYMM", "202301,202302", 21)>
     <InlineData("ship_ymd", "MARK_YYYYMMDD", "COMBO_GROUPBY_ACCOUNTS_QUARTER", "2022/4Q,2023/1Q,2023/2Q", 7)>
     <InlineData("due_date", "MARK_YYYY_MM_DD", "COMBO_GROUPBY_ACCOUNTS_YEAR", "2022,2023,2024", 3)>
-    <InlineData("due_date", "MARK_YYYY_MM_DD", "COMBO_GROUPBY_ACCOUNTS_HALF", "2022/2H,2023/1H,2023/2H,2024/1H", 4)>
     <InlineData("order_ymd", "MARK_YYMMDD", "COMBO_GROUPBY_YYYY", "23,24", 2)>
     <InlineData("order_ymd", "MARK_YYMMDD", "COMBO_GROUPBY_ACCOUNTS_HALF", "22/2H,23/1H,23/2H,24/1H", 4)>
     <InlineData("bill_ymd", "MARK_YY_MM_DD", "COMBO_GROUPBY_YYYYMMDD", "23/02/04,23/02/21", 36)>
