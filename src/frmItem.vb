@@ -24,8 +24,8 @@ Public Class frmItem
     Public Property UniqueDatabaseName As String = ""
     Public Property TableName As String = ""
     ''' <summary>
-    ''' Keyed by the column name as returned from the database. A save clears and refills the same
-    ''' instance, so a dictionary passed in by the caller holds the new entries afterwards.
+    ''' Keyed by the column name as returned from the database. A save replaces it with a new
+    ''' dictionary, so one passed in by the caller is never changed.
     ''' </summary>
     Public Property ItemInfoDictionary As Dictionary(Of String, clsTagConfig.ItemInfoStruct) = Nothing
     ''' <summary>
@@ -120,13 +120,9 @@ Public Class frmItem
     Private Sub btnSave_Click(sender As System.Object, e As System.EventArgs) Handles btnSave.Click
         Try
             Me.Cursor = Cursors.WaitCursor
-            If (Me.ItemInfoDictionary Is Nothing) Then
-                Me.ItemInfoDictionary = New Dictionary(Of String, clsTagConfig.ItemInfoStruct)
-            Else
-                ' The dictionary is emptied before validation. If a duplicate stops the save, it
-                ' holds only the rows checked before that one, and SaveFlag stays False.
-                Me.ItemInfoDictionary.Clear()
-            End If
+            ' The result is built in a new dictionary, so the caller's stays as it was unless the
+            ' save goes through.
+            Dim newItemInfoDictionary As New Dictionary(Of String, clsTagConfig.ItemInfoStruct)
             Dim itemNameList As New List(Of String)
             Dim row As DataGridViewRow
             For Each row In Me.grdList.Rows
@@ -172,7 +168,7 @@ Public Class frmItem
                 End If
 
                 ' Column names come from the table, so the key is unique per row.
-                Me.ItemInfoDictionary.Add(info.Name, info)
+                newItemInfoDictionary.Add(info.Name, info)
                 If (info.Subname = "") Then
                     itemNameList.Add(info.Name)
                 Else
@@ -180,6 +176,7 @@ Public Class frmItem
                 End If
             Next
             '----------------------------------------------------------------
+            Me.ItemInfoDictionary = newItemInfoDictionary
             MsgBox(My.Resources.Message.CUSTUM_SAVE_CONFIRM, MsgBoxStyle.OkOnly, Me.Text)
             Me.SaveFlag = True
             Me.Close()
@@ -216,9 +213,8 @@ Public Class frmItem
                 Next
                 Me.mnuitemCut.Enabled = flag
             End If
-            ' Clipboard.GetDataObject can return Nothing, and any resulting exception is reported
-            ' by the Catch below.
-            Dim clipText As String = Clipboard.GetDataObject().GetData(DataFormats.UnicodeText)
+            ' GetData returns Nothing when the clipboard holds no text.
+            Dim clipText As String = Clipboard.GetData(DataFormats.UnicodeText)
             If (clipText Is Nothing) Then
                 Me.mnuitemPaste.Enabled = False
             Else
@@ -303,7 +299,7 @@ Public Class frmItem
     Private Sub mnuitemPaste_Click(ByVal sender As System.Object, _
                                    ByVal e As System.EventArgs) Handles mnuitemPaste.Click
         Try
-            Dim clipText As String = Clipboard.GetDataObject().GetData(DataFormats.UnicodeText)
+            Dim clipText As String = Clipboard.GetData(DataFormats.UnicodeText)
             If (clipText Is Nothing) Then
                 Return
             End If

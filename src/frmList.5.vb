@@ -95,7 +95,7 @@ Partial Public Class frmList
             Dim clipBoad As String
             ' GetData returns Nothing when the clipboard holds no text, and Paste is then disabled
             ' for this opening of the menu.
-            clipBoad = Clipboard.GetDataObject().GetData(DataFormats.UnicodeText)
+            clipBoad = Clipboard.GetData(DataFormats.UnicodeText)
             If clipBoad Is Nothing Then
                 mnuitemNarrowPaste.Enabled = False
             Else
@@ -251,7 +251,7 @@ Partial Public Class frmList
     Private Sub mnuitemNarrowPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuitemNarrowPaste.Click
         Try
             Dim clipBoad As String
-            clipBoad = Clipboard.GetDataObject().GetData(DataFormats.UnicodeText)
+            clipBoad = Clipboard.GetData(DataFormats.UnicodeText)
             If clipBoad Is Nothing Then
                 ' This exit comes before the wait cursor is set. The Finally block still runs and
                 ' resets the cursor and VirtualMode.

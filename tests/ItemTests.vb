@@ -43,6 +43,10 @@ Public Class ItemTests
         list.btnItemSet.PerformClick()
         Assert.Equal({"項目名が重複して指定されています"}, program.Watcher.Messages)
         Assert.False(list.ItemCustomFlag)
+        list.rdoItemSubname.Checked = True
+        list.btnRefresh.PerformClick()
+        Assert.Equal({"id", "item_code", "商品名"}, ListWindowFixture.Headers(list).Take(3))
+        Assert.Contains("金額", ListWindowFixture.Headers(list))
     End Sub
 
     <Fact>
@@ -51,8 +55,10 @@ Public Class ItemTests
         program.Watcher.OnForm(Of frmItem)(Sub(dialog)
                                                Dim grid As DataGridView = dialog.grdList
                                                grid.CurrentCell = grid(1, 0)
+                                               Clipboard.Clear()
                                                Raise(dialog.mnuList, "OnOpening", New ComponentModel.CancelEventArgs())
                                                state.Add("cut on a name: " & dialog.mnuitemCut.Enabled)
+                                               state.Add("paste with nothing copied: " & dialog.mnuitemPaste.Enabled)
                                                grid.ClearSelection()
                                                grid(3, 0).Value = "一"
                                                grid(3, 1).Value = "二"
@@ -63,6 +69,7 @@ Public Class ItemTests
                                                dialog.mnuitemCut.PerformClick()
                                                state.Add("cut: " & Convert.ToString(grid(3, 0).Value) & Convert.ToString(grid(3, 1).Value))
                                                grid.CurrentCell = grid(4, 2)
+                                               Raise(dialog.mnuList, "OnOpening", New ComponentModel.CancelEventArgs())
                                                dialog.mnuitemPaste.PerformClick()
                                                state.Add("pasted: " & Convert.ToString(grid(4, 2).Value) & Convert.ToString(grid(4, 3).Value))
                                                dialog.mnuitemAllSelect.PerformClick()
@@ -70,7 +77,8 @@ Public Class ItemTests
                                                dialog.btnClose.PerformClick()
                                            End Sub)
         list.btnItemSet.PerformClick()
-        Assert.Equal({"cut on a name: False", "cut: True", "cut: ", "pasted: 一二", "selected: 70"}, state)
+        Assert.Empty(program.Watcher.Messages)
+        Assert.Equal({"cut on a name: False", "paste with nothing copied: False", "cut: True", "cut: ", "pasted: 一二", "selected: 70"}, state)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

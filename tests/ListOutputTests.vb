@@ -19,8 +19,12 @@ Public Class ListOutputTests
         Dim list As frmList = program.OpenList("customers")
         Narrow(list, "name", "region")
         Assert.Equal({"name", "region"}, list.grdNarrowData.Columns.Cast(Of DataGridViewColumn)().Select(Function(c) c.HeaderText))
+        Clipboard.Clear()
+        Raise(list.mnuNarrow, "OnOpening", New ComponentModel.CancelEventArgs())
+        Assert.False(list.mnuitemNarrowPaste.Enabled)
         Clipboard.SetText("佐藤食品" & vbTab & vbLf & " 鈴木物産 " & vbTab & "関西" & vbCrLf & "山田商店" & vbTab & "関西")
         list.grdNarrowData.CurrentCell = list.grdNarrowData(0, 0)
+        Raise(list.mnuNarrow, "OnOpening", New ComponentModel.CancelEventArgs())
         list.mnuitemNarrowPaste.PerformClick()
         Assert.Equal("山田商店", list.grdNarrowData(0, 2).Value)
         list.chkTrim.Checked = True
