@@ -85,17 +85,17 @@ Public Class clsDBAccessForOracle
         Dim tableInfo As TableInfoStruct
 
         Try
-            ' The left joins keep columns that belong to no constraint, and those columns get
-            ' 'N' for primary.
+            ' The left join keeps columns outside the owner's primary key, and those columns get
+            ' 'N' for primary; other constraints are not joined, so each column comes once.
             sqlstr = "SELECT a.column_id, a.column_name, a.data_type, " &
                         "(case when c.constraint_type = 'P' then 'Y' else 'N' end) ""primary"", " &
                         "a.nullable, " &
                         "d.comments " &
                         "FROM all_tab_columns a " &
-                            "LEFT OUTER JOIN user_cons_columns b " &
-                            "ON (a.owner = b.owner) AND (a.table_name = b.table_name) AND (a.column_name = b.column_name) AND (a.column_id = b.position) " &
-                            "LEFT OUTER JOIN user_constraints c " &
-                            "ON (b.owner = c.owner) AND (b.table_name = c.table_name) AND  (b.constraint_name = c.constraint_name) " &
+                            "LEFT OUTER JOIN (all_cons_columns b " &
+                            "INNER JOIN all_constraints c " &
+                            "ON (b.owner = c.owner) AND (b.table_name = c.table_name) AND  (b.constraint_name = c.constraint_name) AND (c.constraint_type = 'P')) " &
+                            "ON (a.owner = b.owner) AND (a.table_name = b.table_name) AND (a.column_name = b.column_name) " &
                             "LEFT OUTER JOIN all_col_comments d " &
                             "ON (a.owner = d.owner) AND (a.table_name = d.table_name) AND (a.column_name = d.column_name) " &
                         "WHERE (a.owner ='" & Replace(argDatabaseName.ToUpper(), "'", "''") & "') AND (a.table_name = '" & Replace(argTableName, "'", "''") & "') " &

@@ -173,7 +173,9 @@ Public Class clsDBAccessForSQLServer
                 ' types show the bare name.
                 Select Case tableInfo.TypeName
                     Case "char", "varchar", "nvarchar"
-                        tableInfo.TypeName = tableInfo.TypeName & "(" & l_DR.Item("LENGTH") & ")"
+                        ' PRECISION holds the declared size in characters; LENGTH counts bytes,
+                        ' two per character of nvarchar.
+                        tableInfo.TypeName = tableInfo.TypeName & "(" & l_DR.Item("PRECISION") & ")"
                     Case "decimal"
                         tableInfo.TypeName = tableInfo.TypeName & "(" & l_DR.Item("PRECISION") & "," & l_DR.Item("SCALE") & ")"
                 End Select

@@ -214,9 +214,9 @@ Public Class clsDataGridViewGroupByComboBoxCell
         End If
 
         ' A choice the new list no longer offers is cleared to "", for example ITEM_SUM kept after
-        ' switching to a date type. A Nothing value also ends up as "", since the list never
-        ' contains it.
-        If Items.Contains(cellValue) = False Then
+        ' switching to a date type. A Nothing value also ends up as "", without asking the list,
+        ' which refuses Nothing.
+        If cellValue Is Nothing OrElse Items.Contains(cellValue) = False Then
             '不正項目のため、値を置き換える
             Me.Value = ""
         Else

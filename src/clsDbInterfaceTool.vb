@@ -378,20 +378,21 @@ Public Class clsDbInterfaceTool
 
                     ' With no rows, no file is created or overwritten and the result is False.
                     If myDataReader.HasRows Then
-                        Dim myFileStram As FileStream
-                        ' FileMode.Create replaces any existing file.
-                        myFileStram = New FileStream(argOutputFileName, FileMode.Create, FileAccess.Write)
-                        Dim myBinartWriter As New BinaryWriter(myFileStram)
+                        ' FileMode.Create replaces any existing file. Using closes it when a
+                        ' row throws, too.
+                        Using myFileStram As New FileStream(argOutputFileName, FileMode.Create, FileAccess.Write)
+                            Dim myBinartWriter As New BinaryWriter(myFileStram)
 
-                        Do While myDataReader.Read
-                            ' A NULL value arrives as DBNull, and this cast throws on it.
-                            myFileData = CType(myDataReader.GetValue(0), Byte())
-                            myBinartWriter.Write(myFileData, 0, myFileData.Length)
-                            myBinartWriter.Flush()
-                        Loop
-                        myBinartWriter.Close()
-                        myFileStram.Close()
-                        myByteResult = True
+                            Do While myDataReader.Read
+                                ' A NULL value arrives as DBNull, and this cast throws on it.
+                                myFileData = CType(myDataReader.GetValue(0), Byte())
+                                myBinartWriter.Write(myFileData, 0, myFileData.Length)
+                                myBinartWriter.Flush()
+                            Loop
+                            myBinartWriter.Close()
+                            myFileStram.Close()
+                            myByteResult = True
+                        End Using
                     End If
                     myDataReader.Close()
                     myConnection.Close()

@@ -167,6 +167,8 @@ Public Class clsPersonalConfig
             glbXMLDocument.Load(glbConfigulationFileName)
             open = True
         Catch ex As XmlException
+            ' The unread document is dropped, so a later open reads the file again.
+            glbXMLDocument = Nothing
             open = False
         Catch ex As Exception
             Throw ex

@@ -57,7 +57,7 @@ Partial Public Class frmCondition
                         ' date order only because both sides are fixed width, zero padded and
                         ' start with the year.
                         argCondition = ("SUBSTRB(TO_CHAR(" + argColumnName _
-                                        + ", '9999'), 1, 8) BETWEEN '" + dtpRangeLower.Text.Replace("/", "") + "' AND '" _
+                                        + ", 'FM99999999'), 1, 8) BETWEEN '" + dtpRangeLower.Text.Replace("/", "") + "' AND '" _
                                         + dtpRangeUpper.Text.Replace("/", "") + "'" _
                                         )
                     ElseIf (txtUserType.Text = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD _
@@ -167,7 +167,7 @@ Partial Public Class frmCondition
                     If (txtUserType.Text = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD _
                         AndAlso clsDataTypeJudge.isNumericToDate(txtType.Text) _
                         ) Then
-                        argCondition = ("SUBSTRB(TO_CHAR(" + argColumnName + ", '9999'), 1, 8) >= '" + dtpLower.Text.Replace("/", "") _
+                        argCondition = ("SUBSTRB(TO_CHAR(" + argColumnName + ", 'FM99999999'), 1, 8) >= '" + dtpLower.Text.Replace("/", "") _
                                         + "'" _
                                         )
                     ElseIf (txtUserType.Text = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD _
@@ -234,7 +234,7 @@ Partial Public Class frmCondition
                     If (txtUserType.Text = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD _
                         AndAlso clsDataTypeJudge.isNumericToDate(txtType.Text) _
                         ) Then
-                        argCondition = ("SUBSTRB(TO_CHAR(" + argColumnName + ", '9999'), 1, 8) > '" + dtpOver.Text.Replace("/", "") _
+                        argCondition = ("SUBSTRB(TO_CHAR(" + argColumnName + ", 'FM99999999'), 1, 8) > '" + dtpOver.Text.Replace("/", "") _
                                         + "'" _
                                         )
                     ElseIf (txtUserType.Text = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD _
@@ -301,7 +301,7 @@ Partial Public Class frmCondition
                     If (txtUserType.Text = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD _
                         AndAlso clsDataTypeJudge.isNumericToDate(txtType.Text) _
                         ) Then
-                        argCondition = ("SUBSTRB(TO_CHAR(" + argColumnName + ", '9999'), 1, 8) <= '" + dtpUpper.Text.Replace("/", "") _
+                        argCondition = ("SUBSTRB(TO_CHAR(" + argColumnName + ", 'FM99999999'), 1, 8) <= '" + dtpUpper.Text.Replace("/", "") _
                                         + "'" _
                                         )
                     ElseIf (txtUserType.Text = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD _
@@ -368,7 +368,7 @@ Partial Public Class frmCondition
                     If (txtUserType.Text = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD _
                         AndAlso clsDataTypeJudge.isNumericToDate(txtType.Text) _
                         ) Then
-                        argCondition = ("SUBSTRB(TO_CHAR(" + argColumnName + ", '9999'), 1, 8) < '" + dtpUnder.Text.Replace("/", "") _
+                        argCondition = ("SUBSTRB(TO_CHAR(" + argColumnName + ", 'FM99999999'), 1, 8) < '" + dtpUnder.Text.Replace("/", "") _
                                         + "'" _
                                         )
                     ElseIf (txtUserType.Text = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD _
@@ -435,7 +435,7 @@ Partial Public Class frmCondition
                     If (txtUserType.Text = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD _
                         AndAlso clsDataTypeJudge.isNumericToDate(txtType.Text) _
                         ) Then
-                        argCondition = ("SUBSTRB(TO_CHAR(" + argColumnName + ", '9999'), 1, 8) = '" + dtpAgreement.Text.Replace("/", "") _
+                        argCondition = ("SUBSTRB(TO_CHAR(" + argColumnName + ", 'FM99999999'), 1, 8) = '" + dtpAgreement.Text.Replace("/", "") _
                                         + "'" _
                                         )
                     ElseIf (txtUserType.Text = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD _
@@ -502,7 +502,7 @@ Partial Public Class frmCondition
                     If (txtUserType.Text = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD _
                         AndAlso clsDataTypeJudge.isNumericToDate(txtType.Text) _
                         ) Then
-                        argCondition = ("SUBSTRB(TO_CHAR(" + argColumnName + ", '9999'), 1, 8) <> '" + dtpDisagreement.Text.Replace("/", "") _
+                        argCondition = ("SUBSTRB(TO_CHAR(" + argColumnName + ", 'FM99999999'), 1, 8) <> '" + dtpDisagreement.Text.Replace("/", "") _
                                         + "'" _
                                         )
                     ElseIf (txtUserType.Text = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD _
@@ -605,7 +605,7 @@ Partial Public Class frmCondition
                         ' lower offset of -7 and an upper offset of 0, the filter runs from seven
                         ' days ago through today, eight calendar days in all. If the lower offset
                         ' is greater than the upper one, BETWEEN matches no rows.
-                        argCondition = ("SUBSTRB(TO_CHAR(" & argColumnName & ", '9999'), 1, 8) BETWEEN TO_CHAR(SYSDATE + (" _
+                        argCondition = ("SUBSTRB(TO_CHAR(" & argColumnName & ", 'FM99999999'), 1, 8) BETWEEN TO_CHAR(SYSDATE + (" _
                                         & numDateLower.Value & "), 'YYYYMMDD') AND TO_CHAR(SYSDATE + (" & numDateUpper.Value & "), 'YYYYMMDD')" _
                                         )
                     ElseIf (txtUserType.Text = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD _
@@ -635,7 +635,7 @@ Partial Public Class frmCondition
                     ElseIf (txtUserType.Text = clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD _
                             AndAlso clsDataTypeJudge.isTextToDate(txtType.Text) _
                             ) Then
-                        argCondition = ("SUBSTRB(" & argColumnName & ", 1, 8) BETWEEN TO_CHAR(SYSDATE + (" _
+                        argCondition = ("SUBSTRB(" & argColumnName & ", 1, 6) BETWEEN TO_CHAR(SYSDATE + (" _
                                         & numDateLower.Value & "), 'YYMMDD') AND TO_CHAR(SYSDATE + (" & numDateUpper.Value & "), 'YYMMDD')" _
                                         )
                     Else
@@ -685,7 +685,7 @@ Partial Public Class frmCondition
                     ElseIf (txtUserType.Text = clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD _
                             AndAlso clsDataTypeJudge.isTextToDate(txtType.Text) _
                             ) Then
-                        argCondition = ("Left([" & argColumnName & "], 8) BETWEEN Convert(varchar, DateAdd(day, " _
+                        argCondition = ("Left([" & argColumnName & "], 6) BETWEEN Convert(varchar, DateAdd(day, " _
                                         & numDateLower.Value & ", GETDATE()), 12) AND Convert(varchar, DateAdd(day, " & numDateUpper.Value _
                                         & ", GETDATE()), 12)" _
                                         )

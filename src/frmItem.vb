@@ -320,17 +320,18 @@ Public Class frmItem
                 Return
             End If
 
-            ' CR LF, and LF alone as in Mono's clipboard text, end a line. Text ending in a line
-            ' break gives one extra piece: "a" CR LF "b" CR LF splits into 3 pieces, so y + 3
-            ' must not exceed the row count.
+            ' CR LF, and LF alone as in Mono's clipboard text, end a line. A line break at the end,
+            ' as a spreadsheet writes, starts no line: "a" CR LF "b" CR LF pastes 2 rows.
             Dim row As String() = clipText.Replace(vbCrLf, vbLf).Split(vbLf)
+            If row.Length > 1 AndAlso row(row.Length - 1) = "" Then ReDim Preserve row(row.Length - 2)
             If (y + row.Length > Me.grdList.Rows.Count) Then
                 MsgBox(My.Resources.Message.PASTE_RANGE_OVER, MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, My.Resources.FormParts.FORM_LIST_CAPTION)
                 Return
             End If
 
             Dim col As String()
-            Dim delimiters As Char() = {vbTab, vbCr, vbLf}
+            ' Tabs are kept, so an empty first or last field stays in its own column.
+            Dim delimiters As Char() = {vbCr, vbLf}
             Dim r As Integer
             For r = 0 To row.Length - 1
                 ' An empty piece comes from consecutive CRs. It clears only the start column of

@@ -536,6 +536,7 @@ Partial Public Class frmList
                 ItemInfoDictionary = dlg.ItemInfoDictionary
                 enabledButton(False)
             End If
+            dlg.Dispose()
 
         Catch ex As Exception
             MsgBox(My.Resources.Message.EXCEPTION_OCCURRED _
@@ -688,8 +689,9 @@ Partial Public Class frmList
     Private Sub btnColumnON_Click(sender As System.Object, e As System.EventArgs) Handles btnColumnON.Click
         Dim i As Integer
 
+        ' Columns that cannot be output keep their locked, unchecked box.
         For i = 0 To grdColumn.Rows.Count - 1
-            grdColumn.Rows(i).Cells(0).Value = True
+            If grdColumn.Rows(i).Cells(0).ReadOnly = False Then grdColumn.Rows(i).Cells(0).Value = True
         Next
         enabledButton(False)
     End Sub

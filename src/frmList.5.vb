@@ -266,6 +266,8 @@ Partial Public Class frmList
                 '貼付データを配列へ
                 ' A line ends with CR LF, or with LF alone in Mono's clipboard text.
                 Dim allLine As String() = clipBoad.Replace(vbCrLf, vbLf).Split(ControlChars.Lf)
+                ' A spreadsheet ends its text with a line break, which starts no line of its own.
+                If allLine.Length > 1 AndAlso allLine(allLine.Length - 1) = "" Then ReDim Preserve allLine(allLine.Length - 2)
 
                 If Me.grdNarrowData.AllowUserToAddRows = True Then
                     ' Rows.Count includes the new-row placeholder, and the loop runs from 0, so it
@@ -282,10 +284,9 @@ Partial Public Class frmList
                     Exit Sub
                 End If
 
-                ' Trimming also strips tabs, so empty leading or trailing fields of a row are
-                ' dropped rather than kept as blanks. For example, a tab followed by A pastes A
-                ' into the start column instead of the next one.
-                Dim trimChars As Char() = {ControlChars.Tab, ControlChars.Cr, ControlChars.Lf}
+                ' Tabs are not trimmed, so empty leading or trailing fields of a row are kept as
+                ' blanks. For example, a tab followed by A pastes A into the column after the start.
+                Dim trimChars As Char() = {ControlChars.Cr, ControlChars.Lf}
 
                 Dim lineLoop As Integer
                 For lineLoop = 0 To allLine.Length - 1

@@ -719,7 +719,7 @@ Partial Public Class frmList
                     If OutputCriteria.ContainsKey(Me.cmbSortColumn1.Text) Then
                         OrderStr += OutputCriteria(Me.cmbSortColumn1.Text)
                     Else
-                        OrderStr += Me.cmbSortColumn1.Text
+                        OrderStr += "[" + Me.cmbSortColumn1.Text + "]"
                     End If
                     If Me.cmbSortDirection1.Text = My.Resources.FormParts.COMBO_SORT_DIRECTION_DESC Then
                         OrderStr += " DESC"
@@ -745,7 +745,7 @@ Partial Public Class frmList
                     If OutputCriteria.ContainsKey(Me.cmbSortColumn2.Text) Then
                         OrderStr += OutputCriteria(Me.cmbSortColumn2.Text)
                     Else
-                        OrderStr += Me.cmbSortColumn2.Text
+                        OrderStr += "[" + Me.cmbSortColumn2.Text + "]"
                     End If
                     If Me.cmbSortDirection2.Text = My.Resources.FormParts.COMBO_SORT_DIRECTION_DESC Then
                         OrderStr += " DESC"
@@ -776,7 +776,7 @@ Partial Public Class frmList
                     If OutputCriteria.ContainsKey(Me.cmbSortColumn3.Text) Then
                         OrderStr += OutputCriteria(Me.cmbSortColumn3.Text)
                     Else
-                        OrderStr += Me.cmbSortColumn3.Text
+                        OrderStr += "[" + Me.cmbSortColumn3.Text + "]"
                     End If
                     If Me.cmbSortDirection3.Text = My.Resources.FormParts.COMBO_SORT_DIRECTION_DESC Then
                         OrderStr += " DESC"

@@ -102,7 +102,7 @@ Partial Public Class frmList
                                 strGroupByValue = "TO_CHAR(" & outputColumn & ", 'YYYY/MM/DD')"
                             ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD AndAlso _
                                    clsDataTypeJudge.isNumericToDate(Me.ColumnDictionary.Item(outputColumn)) = True Then
-                                strGroupByValue = "SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 1, 8)"
+                                strGroupByValue = "SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 8)"
                             ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD Then
                                 strGroupByValue = "SUBSTRB(" & outputColumn & ", 1, 8)"
                             ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD Then
@@ -131,7 +131,7 @@ Partial Public Class frmList
                                 strGroupByValue = "TO_CHAR(" & outputColumn & ", 'YYYY/MM')"
                             ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD AndAlso _
                                    clsDataTypeJudge.isNumericToDate(Me.ColumnDictionary.Item(outputColumn)) = True Then
-                                strGroupByValue = "SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 1, 6)"
+                                strGroupByValue = "SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 6)"
                             ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD Then
                                 ' Month prefixes are 6 for YYYYMMDD, 7 for YYYY/MM/DD, 4 for
                                 ' YYMMDD and 5 for YY/MM/DD. For example, '2011/02/15' becomes
@@ -160,7 +160,7 @@ Partial Public Class frmList
                                    clsDataTypeJudge.isNumericToDate(Me.ColumnDictionary.Item(outputColumn)) = True Then
                                 ' In the year grouping, the YYYYMMDD format also needs the column
                                 ' to be judged numeric or text. Otherwise no branch matches.
-                                strGroupByValue = "SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 1, 4)"
+                                strGroupByValue = "SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 4)"
                             ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD AndAlso _
                                    clsDataTypeJudge.isTextToDate(Me.ColumnDictionary.Item(outputColumn)) = True Then
                                 strGroupByValue = "SUBSTRB(" & outputColumn & ", 1, 4)"
@@ -206,9 +206,9 @@ Partial Public Class frmList
                                 ' long; anything shorter is returned as text by ELSE. For closing
                                 ' month 0 the first range, '01' to '00', is empty.
                                 groupByValue = "(CASE " & _
-                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", '9999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 5, 2) BETWEEN '01' AND '" & String.Format("{0:00}", yBaseMonth) & "') THEN TO_CHAR(TO_NUMBER(SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 1, 4), '9999') - 1, '9999') " & _
-                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", '9999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth + 1) & "' AND '12') THEN SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 1, 4) " & _
-                                               "ELSE TO_CHAR(" & outputColumn & ", '9999') " & _
+                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", 'FM99999999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 5, 2) BETWEEN '01' AND '" & String.Format("{0:00}", yBaseMonth) & "') THEN TO_CHAR(TO_NUMBER(SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 4), '9999') - 1, 'FM9999') " & _
+                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", 'FM99999999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth + 1) & "' AND '12') THEN SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 4) " & _
+                                               "ELSE TO_CHAR(" & outputColumn & ", 'FM99999999') " & _
                                                "END)"
                             ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD OrElse _
                                    CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD OrElse _
@@ -246,7 +246,7 @@ Partial Public Class frmList
                                     ' short to hold a month is returned unchanged by ELSE.
                                     groupByValue = "(CASE " & _
                                                    "WHEN (LENGTHB(" & outputColumn & ") >= " & lengthBase & ") AND (SUBSTRB(" & outputColumn & ", 1, " & yearBase & ") = '00') AND (SUBSTRB(" & outputColumn & ", " & sectionBase & ", 2) BETWEEN '01' AND '" & String.Format("{0:00}", yBaseMonth) & "') THEN '99' " & _
-                                                   "WHEN (LENGTHB(" & outputColumn & ") >= " & lengthBase & ") AND (SUBSTRB(" & outputColumn & ", " & sectionBase & ", 2) BETWEEN '01' AND '" & String.Format("{0:00}", yBaseMonth) & "') THEN LPAD(TO_CHAR(TO_NUMBER(SUBSTRB(" & outputColumn & ", 1, " & yearBase & "), '9999') - 1, '9999'), " & yearBase & ", '0') " & _
+                                                   "WHEN (LENGTHB(" & outputColumn & ") >= " & lengthBase & ") AND (SUBSTRB(" & outputColumn & ", " & sectionBase & ", 2) BETWEEN '01' AND '" & String.Format("{0:00}", yBaseMonth) & "') THEN LPAD(TO_CHAR(TO_NUMBER(SUBSTRB(" & outputColumn & ", 1, " & yearBase & "), '9999') - 1, 'FM9999'), " & yearBase & ", '0') " & _
                                                    "WHEN (LENGTHB(" & outputColumn & ") >= " & lengthBase & ") AND (SUBSTRB(" & outputColumn & ", " & sectionBase & ", 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth + 1) & "' AND '12') THEN SUBSTRB(" & outputColumn & ", 1, " & yearBase & ") " & _
                                                    "ELSE " & outputColumn & " " & _
                                                    "END)"
@@ -296,11 +296,11 @@ Partial Public Class frmList
                                 ' '01', and 15 formats as '15', which sorts after '12'. A range
                                 ' such as '01' to '-03' is therefore empty.
                                 groupByValue = "(CASE " & _
-                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", '9999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth) & "' AND '" & String.Format("{0:00}", yBaseMonth + 5) & "') THEN CONCAT(SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 1, 4), '/1H') " & _
-                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", '9999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth + 6) & "' AND '12') THEN CONCAT(SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 1, 4), '/2H') " & _
-                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", '9999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 5, 2) BETWEEN '01' AND '" & String.Format("{0:00}", yBaseMonth - 7) & "') THEN CONCAT(TO_CHAR(TO_NUMBER(SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 1, 4), '9999') - 1, '9999'), '/1H') " & _
-                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", '9999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth - 6) & "' AND '" & String.Format("{0:00}", yBaseMonth - 1) & "') THEN CONCAT(TO_CHAR(TO_NUMBER(SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 1, 4), '9999') - 1, '9999'), '/2H') " & _
-                                               "ELSE TO_CHAR(" & outputColumn & ", '9999') " & _
+                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", 'FM99999999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth) & "' AND '" & String.Format("{0:00}", yBaseMonth + 5) & "') THEN CONCAT(SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 4), '/1H') " & _
+                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", 'FM99999999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth + 6) & "' AND '12') THEN CONCAT(SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 4), '/2H') " & _
+                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", 'FM99999999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 5, 2) BETWEEN '01' AND '" & String.Format("{0:00}", yBaseMonth - 7) & "') THEN CONCAT(TO_CHAR(TO_NUMBER(SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 4), '9999') - 1, 'FM9999'), '/1H') " & _
+                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", 'FM99999999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth - 6) & "' AND '" & String.Format("{0:00}", yBaseMonth - 1) & "') THEN CONCAT(TO_CHAR(TO_NUMBER(SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 4), '9999') - 1, 'FM9999'), '/2H') " & _
+                                               "ELSE TO_CHAR(" & outputColumn & ", 'FM99999999') " & _
                                                "END)"
                             ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD OrElse _
                                    CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD OrElse _
@@ -347,10 +347,10 @@ Partial Public Class frmList
                                                         "THEN '99/2H' " & _
                                                    "WHEN (LENGTHB(" & outputColumn & ") >= " & lengthBase & ") AND " & _
                                                         "(SUBSTRB(" & outputColumn & ", " & sectionBase & ", 2) BETWEEN '01' AND '" & String.Format("{0:00}", yBaseMonth - 7) & "') " & _
-                                                        "THEN CONCAT(LPAD(TO_CHAR(TO_NUMBER(SUBSTRB(" & outputColumn & ", 1, " & yearBase & "), '9999') - 1, '9999'), " & yearBase & ", '0'), '/1H') " & _
+                                                        "THEN CONCAT(LPAD(TO_CHAR(TO_NUMBER(SUBSTRB(" & outputColumn & ", 1, " & yearBase & "), '9999') - 1, 'FM9999'), " & yearBase & ", '0'), '/1H') " & _
                                                    "WHEN (LENGTHB(" & outputColumn & ") >= " & lengthBase & ") AND " & _
                                                         "(SUBSTRB(" & outputColumn & ", " & sectionBase & ", 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth - 6) & "' AND '" & String.Format("{0:00}", yBaseMonth - 1) & "') " & _
-                                                        "THEN CONCAT(LPAD(TO_CHAR(TO_NUMBER(SUBSTRB(" & outputColumn & ", 1, " & yearBase & "), '9999') - 1, '9999'), " & yearBase & ", '0'), '/2H') " & _
+                                                        "THEN CONCAT(LPAD(TO_CHAR(TO_NUMBER(SUBSTRB(" & outputColumn & ", 1, " & yearBase & "), '9999') - 1, 'FM9999'), " & yearBase & ", '0'), '/2H') " & _
                                                    "ELSE " & outputColumn & " " & _
                                                    "END)"
                                 End If
@@ -393,15 +393,15 @@ Partial Public Class frmList
                             ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD AndAlso _
                                    clsDataTypeJudge.isNumericToDate(Me.ColumnDictionary.Item(outputColumn)) = True Then
                                 groupByValue = "(CASE " & _
-                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", '9999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth) & "' AND '" & String.Format("{0:00}", yBaseMonth + 2) & "') THEN CONCAT(SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 1, 4), '/1Q') " & _
-                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", '9999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth + 3) & "' AND '" & String.Format("{0:00}", yBaseMonth + 5) & "') THEN CONCAT(SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 1, 4), '/2Q') " & _
-                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", '9999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth + 6) & "' AND '" & String.Format("{0:00}", yBaseMonth + 8) & "') THEN CONCAT(SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 1, 4), '/3Q') " & _
-                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", '9999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth + 9) & "' AND '12') THEN CONCAT(SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 1, 4), '/4Q') " & _
-                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", '9999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth - 12) & "' AND '" & String.Format("{0:00}", yBaseMonth - 10) & "') THEN CONCAT(TO_CHAR(TO_NUMBER(SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 1, 4), '9999') - 1, '9999'), '/1Q') " & _
-                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", '9999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth - 9) & "' AND '" & String.Format("{0:00}", yBaseMonth - 7) & "') THEN CONCAT(TO_CHAR(TO_NUMBER(SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 1, 4), '9999') - 1, '9999'), '/2Q') " & _
-                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", '9999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth - 6) & "' AND '" & String.Format("{0:00}", yBaseMonth - 4) & "') THEN CONCAT(TO_CHAR(TO_NUMBER(SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 1, 4), '9999') - 1, '9999'), '/3Q') " & _
-                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", '9999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth - 3) & "' AND '" & String.Format("{0:00}", yBaseMonth - 1) & "') THEN CONCAT(TO_CHAR(TO_NUMBER(SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 1, 4), '9999') - 1, '9999'), '/4Q') " & _
-                                               "ELSE TO_CHAR(" & outputColumn & ", '9999') " & _
+                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", 'FM99999999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth) & "' AND '" & String.Format("{0:00}", yBaseMonth + 2) & "') THEN CONCAT(SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 4), '/1Q') " & _
+                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", 'FM99999999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth + 3) & "' AND '" & String.Format("{0:00}", yBaseMonth + 5) & "') THEN CONCAT(SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 4), '/2Q') " & _
+                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", 'FM99999999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth + 6) & "' AND '" & String.Format("{0:00}", yBaseMonth + 8) & "') THEN CONCAT(SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 4), '/3Q') " & _
+                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", 'FM99999999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth + 9) & "' AND '12') THEN CONCAT(SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 4), '/4Q') " & _
+                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", 'FM99999999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth - 12) & "' AND '" & String.Format("{0:00}", yBaseMonth - 10) & "') THEN CONCAT(TO_CHAR(TO_NUMBER(SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 4), '9999') - 1, 'FM9999'), '/1Q') " & _
+                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", 'FM99999999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth - 9) & "' AND '" & String.Format("{0:00}", yBaseMonth - 7) & "') THEN CONCAT(TO_CHAR(TO_NUMBER(SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 4), '9999') - 1, 'FM9999'), '/2Q') " & _
+                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", 'FM99999999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth - 6) & "' AND '" & String.Format("{0:00}", yBaseMonth - 4) & "') THEN CONCAT(TO_CHAR(TO_NUMBER(SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 4), '9999') - 1, 'FM9999'), '/3Q') " & _
+                                               "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", 'FM99999999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth - 3) & "' AND '" & String.Format("{0:00}", yBaseMonth - 1) & "') THEN CONCAT(TO_CHAR(TO_NUMBER(SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 4), '9999') - 1, 'FM9999'), '/4Q') " & _
+                                               "ELSE TO_CHAR(" & outputColumn & ", 'FM99999999') " & _
                                                "END)"
                             ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD OrElse _
                                    CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD OrElse _
@@ -457,16 +457,16 @@ Partial Public Class frmList
                                                         "THEN '99/4Q' " & _
                                                    "WHEN (LENGTHB(" & outputColumn & ") >= " & lengthBase & ") AND " & _
                                                         "(SUBSTRB(" & outputColumn & ", " & sectionBase & ", 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth - 12) & "' AND '" & String.Format("{0:00}", yBaseMonth - 10) & "') " & _
-                                                        "THEN CONCAT(LPAD(TO_CHAR(TO_NUMBER(SUBSTRB(" & outputColumn & ", 1, " & yearBase & "), '9999') - 1, '9999'), " & yearBase & ", '0'), '/1Q') " & _
+                                                        "THEN CONCAT(LPAD(TO_CHAR(TO_NUMBER(SUBSTRB(" & outputColumn & ", 1, " & yearBase & "), '9999') - 1, 'FM9999'), " & yearBase & ", '0'), '/1Q') " & _
                                                    "WHEN (LENGTHB(" & outputColumn & ") >= " & lengthBase & ") AND " & _
                                                         "(SUBSTRB(" & outputColumn & ", " & sectionBase & ", 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth - 9) & "' AND '" & String.Format("{0:00}", yBaseMonth - 7) & "') " & _
-                                                        "THEN CONCAT(LPAD(TO_CHAR(TO_NUMBER(SUBSTRB(" & outputColumn & ", 1, " & yearBase & "), '9999') - 1, '9999'), " & yearBase & ", '0'), '/2Q') " & _
+                                                        "THEN CONCAT(LPAD(TO_CHAR(TO_NUMBER(SUBSTRB(" & outputColumn & ", 1, " & yearBase & "), '9999') - 1, 'FM9999'), " & yearBase & ", '0'), '/2Q') " & _
                                                    "WHEN (LENGTHB(" & outputColumn & ") >= " & lengthBase & ") AND " & _
                                                         "(SUBSTRB(" & outputColumn & ", " & sectionBase & ", 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth - 6) & "' AND '" & String.Format("{0:00}", yBaseMonth - 4) & "') " & _
-                                                        "THEN CONCAT(LPAD(TO_CHAR(TO_NUMBER(SUBSTRB(" & outputColumn & ", 1, " & yearBase & "), '9999') - 1, '9999'), " & yearBase & ", '0'), '/3Q') " & _
+                                                        "THEN CONCAT(LPAD(TO_CHAR(TO_NUMBER(SUBSTRB(" & outputColumn & ", 1, " & yearBase & "), '9999') - 1, 'FM9999'), " & yearBase & ", '0'), '/3Q') " & _
                                                    "WHEN (LENGTHB(" & outputColumn & ") >= " & lengthBase & ") AND " & _
                                                         "(SUBSTRB(" & outputColumn & ", " & sectionBase & ", 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth - 3) & "' AND '" & String.Format("{0:00}", yBaseMonth - 1) & "') " & _
-                                                        "THEN CONCAT(LPAD(TO_CHAR(TO_NUMBER(SUBSTRB(" & outputColumn & ", 1, " & yearBase & "), '9999') - 1, '9999'), " & yearBase & ", '0'), '/4Q') " & _
+                                                        "THEN CONCAT(LPAD(TO_CHAR(TO_NUMBER(SUBSTRB(" & outputColumn & ", 1, " & yearBase & "), '9999') - 1, 'FM9999'), " & yearBase & ", '0'), '/4Q') " & _
                                                    "ELSE " & outputColumn & " " & _
                                                    "END)"
                                 End If
@@ -506,7 +506,7 @@ Partial Public Class frmList
                                 ' counts bytes, so a length of 3 keeps 'ABC' from 'ABCDE' but
                                 ' fewer characters of multibyte text.
                                 If clsDataTypeJudge.isGroupByNumeric(Me.ColumnDictionary.Item(outputColumn), CStr(row.Cells(4).Value)) Then
-                                    groupByValue = "SUBSTRB(TO_CHAR(" & outputColumn & ", '9999'), 1, " & topNumber & ")"
+                                    groupByValue = "SUBSTRB(TO_CHAR(" & outputColumn & "), 1, " & topNumber & ")"
                                 Else
                                     groupByValue = "SUBSTRB(" & outputColumn & ", 1, " & topNumber & ")"
                                 End If

@@ -171,7 +171,13 @@ Partial Public Class frmList
                 For i As Integer = 0 To dtList.Rows.Count - 1
                     For j As Integer = 0 To dtList.Columns.Count - 1
                         If Not IsDBNull(dtList.Rows(i)(j)) Then
-                            sb.Append(CType(dtList.Rows(i)(j), String))
+                            Dim strValue As String = CType(dtList.Rows(i)(j), String)
+                            ' A value holding the separator, a quote or a line break is quoted,
+                            ' its quotes doubled, so it stays one field.
+                            If strValue.IndexOfAny((argSplitStr & """" & vbCrLf).ToCharArray()) >= 0 Then
+                                strValue = """" & strValue.Replace("""", """""") & """"
+                            End If
+                            sb.Append(strValue)
                         End If
 
                         If j = dtList.Columns.Count - 1 Then

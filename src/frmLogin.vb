@@ -19,6 +19,9 @@ Public Class frmLogin
             If listURL IsNot Nothing AndAlso listURL.Count > 0 Then
                 Dim objWebClient As WebClient = Nothing
                 Try
+                    ' Only the server (or file share) the program was deployed from may hand it
+                    ' settings; a link naming another host downloads nothing.
+                    If New Uri(listURL.Item(0)).Host <> System.Deployment.Application.ApplicationDeployment.CurrentDeployment.UpdateLocation.Host Then Exit Try
                     objWebClient = New WebClient
                     objWebClient.DownloadFile(listURL.Item(0), downloadFileName)
                 Catch ex As Exception
@@ -78,6 +81,7 @@ Public Class frmLogin
                 End If
             End If
         Catch ex As Exception
+            MsgBox(My.Resources.Message.EXCEPTION_OCCURRED & vbCrLf & vbCrLf & My.Resources.Message.DETAIL_INFO_HEADER & vbCrLf & ex.Message, MsgBoxStyle.Critical, My.Resources.FormParts.APPLICATION_NAME)
             Me.Close()
         Finally
             Me.Cursor = Cursors.Default

@@ -90,6 +90,7 @@ Friend Module mdlAppConfig
         LogServerAddress = ""
         LogUserName = ""
         LogPassword = ""
+        LogDatabaseName = ""
         LogTableName = ""
         TableItemInfoDictionary = New Dictionary(Of String, Dictionary(Of String, Dictionary(Of String, ItemInfoStruct)))
         ExcelMaxRowCount = 0

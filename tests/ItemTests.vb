@@ -72,13 +72,18 @@ Public Class ItemTests
                                                Raise(dialog.mnuList, "OnOpening", New ComponentModel.CancelEventArgs())
                                                dialog.mnuitemPaste.PerformClick()
                                                state.Add("pasted: " & Convert.ToString(grid(4, 2).Value) & Convert.ToString(grid(4, 3).Value))
+                                               Clipboard.SetText(vbTab & "三" & vbCrLf)
+                                               grid.CurrentCell = grid(3, 13)
+                                               Raise(dialog.mnuList, "OnOpening", New ComponentModel.CancelEventArgs())
+                                               dialog.mnuitemPaste.PerformClick()
+                                               state.Add("pasted on the last row: " & Convert.ToString(grid(3, 13).Value) & "|" & Convert.ToString(grid(4, 13).Value))
                                                dialog.mnuitemAllSelect.PerformClick()
                                                state.Add("selected: " & grid.SelectedCells.Count)
                                                dialog.btnClose.PerformClick()
                                            End Sub)
         list.btnItemSet.PerformClick()
         Assert.Empty(program.Watcher.Messages)
-        Assert.Equal({"cut on a name: False", "paste with nothing copied: False", "cut: True", "cut: ", "pasted: 一二", "selected: 70"}, state)
+        Assert.Equal({"cut on a name: False", "paste with nothing copied: False", "cut: True", "cut: ", "pasted: 一二", "pasted on the last row: |三", "selected: 70"}, state)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -32,6 +32,20 @@ Public Class ListDisplayTests
     End Sub
 
     <Fact>
+    Public Sub AllOnLeavesLockedColumnsOffAndASortColumnNameIsBracketed()
+        Dim customers As frmList = program.OpenList("customers")
+        customers.btnColumnON.PerformClick()
+        customers.btnRefresh.PerformClick()
+        Assert.Equal({"customer_id", "name", "region"}, ListWindowFixture.Headers(customers))
+        Dim view As frmList = program.OpenList("sales_view")
+        view.cmbSortColumn1.SelectedItem = "sold on"
+        view.cmbSortDirection1.SelectedItem = Texts.FormParts.COMBO_SORT_DIRECTION_DESC
+        view.btnRefresh.PerformClick()
+        Assert.Empty(program.Watcher.Messages)
+        Assert.Equal("36", ListWindowFixture.Cells(view, 0)(0))
+    End Sub
+
+    <Fact>
     Public Sub NoColumnOrAClashingSortIsRefused()
         Dim list As frmList = program.OpenList("sales")
         list.btnColumnOFF.PerformClick()

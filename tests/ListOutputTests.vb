@@ -22,11 +22,14 @@ Public Class ListOutputTests
         Clipboard.Clear()
         Raise(list.mnuNarrow, "OnOpening", New ComponentModel.CancelEventArgs())
         Assert.False(list.mnuitemNarrowPaste.Enabled)
-        Clipboard.SetText("佐藤食品" & vbTab & vbLf & " 鈴木物産 " & vbTab & "関西" & vbCrLf & "山田商店" & vbTab & "関西")
+        ' As a spreadsheet copies it: an empty first field, and a line break at the end.
+        Clipboard.SetText("佐藤食品" & vbTab & vbLf & " 鈴木物産 " & vbTab & "関西" & vbCrLf & "山田商店" & vbTab & "関西" & vbCrLf & vbTab & "関西" & vbCrLf)
         list.grdNarrowData.CurrentCell = list.grdNarrowData(0, 0)
         Raise(list.mnuNarrow, "OnOpening", New ComponentModel.CancelEventArgs())
         list.mnuitemNarrowPaste.PerformClick()
         Assert.Equal("山田商店", list.grdNarrowData(0, 2).Value)
+        Assert.Equal({"", "関西"}, {list.grdNarrowData(0, 3).Value, list.grdNarrowData(1, 3).Value})
+        Assert.Equal(5, list.grdNarrowData.Rows.Count)
         list.chkTrim.Checked = True
         list.btnRefresh.PerformClick()
         Assert.Empty(program.Watcher.Messages)
@@ -66,6 +69,11 @@ Public Class ListOutputTests
         Assert.Equal(6, lines.Length)
         Assert.Equal("なし" & vbTab & "3307.80", File.ReadAllLines(tsv, ShiftJis)(1))
         Assert.Equal(logged + 1, Db.LogCount(list.btnOutputCSV.Text))
+
+        File.Delete(csv)
+        program.Watcher.FileName = csv
+        program.OpenList("customers").btnOutputCSV.PerformClick()
+        Assert.Contains("4,""田中商事, 本店"",九州", File.ReadAllLines(csv, ShiftJis))
     End Sub
 
     <Fact>
@@ -94,7 +102,7 @@ Public Class ListOutputTests
     Public Sub TheOutputGridCopiesAllItsCells()
         Dim list As frmList = program.OpenList("customers")
         list.mnuitemOutputAllSelect.PerformClick()
-        Assert.Equal(9, list.grdOutputData.SelectedCells.Count)
+        Assert.Equal(12, list.grdOutputData.SelectedCells.Count)
         list.mnuitemOutputCopy.PerformClick()
         Assert.Contains("鈴木物産", Clipboard.GetText())
     End Sub

@@ -93,7 +93,7 @@ Public Class TagTests
         Assert.Equal(2, lists.Length)
         Assert.True(lists(0).rdoConditionOR.Checked)
         Assert.Equal({"customer_id", "name"}, ListWindowFixture.Headers(lists(1)))
-        Assert.Equal(3, lists(1).grdOutputData.Rows.Count)
+        Assert.Equal(4, lists(1).grdOutputData.Rows.Count)
     End Sub
 
     <Theory>

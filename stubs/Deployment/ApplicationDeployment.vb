@@ -15,6 +15,12 @@ Namespace System.Deployment.Application
                 Return ""
             End Get
         End Property
+
+        Public ReadOnly Property UpdateLocation As Uri
+            Get
+                Return Nothing
+            End Get
+        End Property
     End Class
 
     Public Class InvalidDeploymentException

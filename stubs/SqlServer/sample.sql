@@ -48,11 +48,13 @@ FROM generate_series(1, 36) AS i;
 CREATE TABLE customers (
     customer_id integer PRIMARY KEY,
     name        nvarchar NOT NULL,
-    region      varchar(20)
+    region      varchar(20),
+    logo        bytea
 );
-INSERT INTO customers VALUES (1, '山田商店', '関東'), (2, '鈴木物産', '関西'), (3, '佐藤食品', NULL);
+INSERT INTO customers VALUES (1, '山田商店', '関東', NULL), (2, '鈴木物産', '関西', NULL), (3, '佐藤食品', NULL, NULL),
+                             (4, '田中商事, 本店', '九州', '\x89504e47');
 
-CREATE VIEW sales_view AS SELECT id, item_name, sold_at, amount FROM sales WHERE paid;
+CREATE VIEW sales_view AS SELECT id, item_name, sold_at, amount, sold_on AS "sold on" FROM sales WHERE paid;
 
 \connect tslog
 SET ROLE tsuser;

@@ -39,9 +39,11 @@ LANGUAGE sql STABLE AS $$
                     WHEN 'integer' THEN 'int' WHEN 'boolean' THEN 'bit' WHEN 'numeric' THEN 'decimal'
                     WHEN 'double precision' THEN 'float' WHEN 'character' THEN 'char'
                     WHEN 'character varying' THEN 'varchar' WHEN 'timestamp without time zone' THEN 'datetime'
-                    WHEN 'time without time zone' THEN 'time' ELSE c.data_type END END,
+                    WHEN 'time without time zone' THEN 'time'
+                    WHEN 'bytea' THEN 'varbinary' ELSE c.data_type END END,
            COALESCE(c.numeric_precision, c.character_maximum_length)::integer,
-           COALESCE(c.character_maximum_length, c.numeric_precision)::integer,
+           -- LENGTH counts bytes, two per character of nvarchar.
+           (CASE WHEN c.domain_name = 'nvarchar' THEN 2 ELSE 1 END * COALESCE(c.character_maximum_length, c.numeric_precision))::integer,
            c.numeric_scale::smallint,
            CASE WHEN c.is_nullable = 'YES' THEN 1 ELSE 0 END::smallint,
            c.ordinal_position::integer
