@@ -39,8 +39,8 @@ Partial Public Class frmList
                 ' Only columns with a user type are passed on. An empty or Nothing cell compares
                 ' equal to "" and is skipped. A repeated column name makes Add throw, which the
                 ' Catch reports.
-                If CType(objRow.Cells(4).Value, String) <> "" Then
-                    tempUserTypeDictionary.Add(CType(objRow.Cells(1).Value, String), CType(objRow.Cells(4).Value, String))
+                If CType(objRow.Cells(COLUMN_USER_TYPE).Value, String) <> "" Then
+                    tempUserTypeDictionary.Add(CType(objRow.Cells(COLUMN_NAME).Value, String), CType(objRow.Cells(COLUMN_USER_TYPE).Value, String))
                 End If
             Next
 
@@ -426,9 +426,9 @@ Partial Public Class frmList
             For i As Integer = 0 To grdColumn.Rows.Count - 1
                 ' Only checked columns are saved. Index -1 and Width 0 remain when the column is
                 ' not shown in grdOutputData.
-                If grdColumn.Rows(i).Cells(0).Value = True Then
+                If grdColumn.Rows(i).Cells(COLUMN_CHECK).Value = True Then
                     Dim columnInfo As clsTagConfig.ColumnOutputInfoStruct
-                    columnInfo.Name = CType(grdColumn.Rows(i).Cells(1).Value, String)
+                    columnInfo.Name = CType(grdColumn.Rows(i).Cells(COLUMN_NAME).Value, String)
                     columnInfo.Index = -1
                     columnInfo.Width = 0
                     For j As Integer = 0 To grdOutputData.Columns.Count - 1
@@ -446,15 +446,15 @@ Partial Public Class frmList
                         End If
                         dgvc = Nothing
                     Next
-                    columnInfo.Group = CType(grdColumn.Rows(i).Cells(2).Value, String)
+                    columnInfo.Group = CType(grdColumn.Rows(i).Cells(COLUMN_GROUP).Value, String)
                     columnInfo.Len = 0
                     ' A length that cannot be converted to Integer is saved as 0.
                     Try
-                        columnInfo.Len = CType(grdColumn.Rows(i).Cells(3).Value, Integer)
+                        columnInfo.Len = CType(grdColumn.Rows(i).Cells(COLUMN_LEN).Value, Integer)
                     Catch ex As Exception
                         columnInfo.Len = 0
                     End Try
-                    columnInfo.UserType = CType(grdColumn.Rows(i).Cells(4).Value, String)
+                    columnInfo.UserType = CType(grdColumn.Rows(i).Cells(COLUMN_USER_TYPE).Value, String)
                     listColumnOutput.Add(columnInfo)
                 End If
             Next

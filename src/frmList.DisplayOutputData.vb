@@ -37,8 +37,8 @@ Partial Public Class frmList
             Dim i As Integer
             For i = 0 To grdColumn.Rows.Count - 1
                 With grdColumn.Rows(i)
-                    If .Cells(0).Value = True Then
-                        listTable.Add(CStr(.Cells(1).Value))
+                    If .Cells(COLUMN_CHECK).Value = True Then
+                        listTable.Add(CStr(.Cells(COLUMN_NAME).Value))
                     End If
 
                 End With
@@ -71,9 +71,9 @@ Partial Public Class frmList
                         For Each rowColumn In grdColumn.Rows
                             ' The last matching table-list row supplies Group (cell 2) and
                             ' UserType (cell 4). If no row matches, both stay empty.
-                            If CStr(rowColumn.Cells.Item(1).Value) = strColumnOutputInfo.Name Then
-                                strColumnOutputInfo.Group = CStr(rowColumn.Cells.Item(2).Value)
-                                strColumnOutputInfo.UserType = CStr(rowColumn.Cells.Item(4).Value)
+                            If CStr(rowColumn.Cells.Item(COLUMN_NAME).Value) = strColumnOutputInfo.Name Then
+                                strColumnOutputInfo.Group = CStr(rowColumn.Cells.Item(COLUMN_GROUP).Value)
+                                strColumnOutputInfo.UserType = CStr(rowColumn.Cells.Item(COLUMN_USER_TYPE).Value)
                             End If
                         Next
 

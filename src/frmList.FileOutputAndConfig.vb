@@ -41,8 +41,8 @@ Partial Public Class frmList
             Dim dicUserType As New Dictionary(Of String, String)
             Dim rowData As DataGridViewRow
             For Each rowData In Me.grdColumn.Rows
-                If CType(rowData.Cells(4).Value, String) <> "" Then
-                    dicUserType.Add(CType(rowData.Cells(1).Value, String), CType(rowData.Cells(4).Value, String))
+                If CType(rowData.Cells(COLUMN_USER_TYPE).Value, String) <> "" Then
+                    dicUserType.Add(CType(rowData.Cells(COLUMN_NAME).Value, String), CType(rowData.Cells(COLUMN_USER_TYPE).Value, String))
                 End If
             Next
 
@@ -349,9 +349,9 @@ Partial Public Class frmList
 
                     '特定カラムの幅を取得
                     iColumnWidth = 0
-                    If objPersonalConfig.getColumnWidthValue(nodeForm, Me.grpColumn.Text + "_" + Me.grdColumn.Columns.Item(1).HeaderText, iColumnWidth) Then
+                    If objPersonalConfig.getColumnWidthValue(nodeForm, Me.grpColumn.Text + "_" + Me.grdColumn.Columns.Item(COLUMN_NAME).HeaderText, iColumnWidth) Then
                         If iColumnWidth > 0 Then
-                            Me.grdColumn.Columns(1).Width = iColumnWidth
+                            Me.grdColumn.Columns(COLUMN_NAME).Width = iColumnWidth
                         End If
                     End If
                 End If
@@ -404,7 +404,7 @@ Partial Public Class frmList
             objPersonalConfig.createSplitterDistanceValueNode(nodeForm, Me.SplitContainer1.SplitterDistance)
 
             '列幅設定用セクションへの書き込み
-            objPersonalConfig.createColumnWidthValueNode(nodeForm, Me.grpColumn.Text + "_" + Me.grdColumn.Columns.Item(1).HeaderText, Me.grdColumn.Columns(1).Width)
+            objPersonalConfig.createColumnWidthValueNode(nodeForm, Me.grpColumn.Text + "_" + Me.grdColumn.Columns.Item(COLUMN_NAME).HeaderText, Me.grdColumn.Columns(COLUMN_NAME).Width)
 
             '更新した内容をXMLファイルに反映する
             objPersonalConfig.close(True)

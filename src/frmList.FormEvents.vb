@@ -91,7 +91,7 @@ Partial Public Class frmList
             numAccountsMonth.Value = CType(AccountsMonth, Decimal)
 
             '   W–â‡
-            objComboBoxColumn = CType(grdColumn.Columns(2), clsDataGridViewGroupByComboBoxColumn)
+            objComboBoxColumn = CType(grdColumn.Columns(COLUMN_GROUP), clsDataGridViewGroupByComboBoxColumn)
             grdColumn.Rows.Clear()
             grdCondition.Rows.Clear()
 
@@ -143,21 +143,21 @@ Partial Public Class frmList
                     '   W–âxA‰Â•ÏƒOƒŠƒbƒh
                     grdColumn.Rows.Add()
                     objRow = grdColumn.Rows(grdColumn.Rows.Count - 1)
-                    objRow.Cells(1).Value = strColumn
+                    objRow.Cells(COLUMN_NAME).Value = strColumn
                     ' Columns whose type cannot be output get an unchecked, read-only selection
                     ' box. The saved selection below only sets the box when it is not read-only,
                     ' so these columns stay unselected.
                     If clsDataTypeJudge.isOutputItem(ColumnDictionary.Item(strColumn)) = False Then
-                        objRow.Cells(0).Value = False
-                        objRow.Cells(0).ReadOnly = True
+                        objRow.Cells(COLUMN_CHECK).Value = False
+                        objRow.Cells(COLUMN_CHECK).ReadOnly = True
                     End If
 
                     '   W–âyA‰Â•ÏƒOƒŠƒbƒh
                     If OutputColumnDictionary IsNot Nothing AndAlso _
                                 OutputColumnDictionary.ContainsKey(strColumn) Then
 
-                        If objRow.Cells(0).ReadOnly = False Then
-                            objRow.Cells(0).Value = True
+                        If objRow.Cells(COLUMN_CHECK).ReadOnly = False Then
+                            objRow.Cells(COLUMN_CHECK).Value = True
                         End If
 
                         '   ƒOƒ‹[ƒvŒ¤ƒZƒbƒg
@@ -166,7 +166,7 @@ Partial Public Class frmList
                         '=============================================
                         '   ƒOƒ‹[ƒvŒ¤ƒZƒbƒg
                         '=============================================
-                        With CType(objRow.Cells(2), clsDataGridViewGroupByComboBoxCell)
+                        With CType(objRow.Cells(COLUMN_GROUP), clsDataGridViewGroupByComboBoxCell)
                             ' setType fills the cell's choices from the column type and the saved
                             ' user type, so it must run before Value is set. A saved group that is
                             ' not among those choices becomes "" and is not assigned.
@@ -185,15 +185,15 @@ Partial Public Class frmList
 
                             ' The length is kept only for ITEM_GROUP_TOP; any other group leaves
                             ' it blank.
-                            objRow.Cells(3).Value = CType(outputItem.Len, String)
+                            objRow.Cells(COLUMN_LEN).Value = CType(outputItem.Len, String)
                         Else
-                            objRow.Cells(3).Value = ""
+                            objRow.Cells(COLUMN_LEN).Value = ""
                         End If
 
                         '=============================================
                         '   ƒ†[ƒU’è‹`Œ^
                         '=============================================
-                        With CType(objRow.Cells(4), clsDataGridViewUserDateComboBoxCell)
+                        With CType(objRow.Cells(COLUMN_USER_TYPE), clsDataGridViewUserDateComboBoxCell)
                             ' Same order as the group cell: the choices are built first, then the
                             ' saved user type is set only if it is among them.
                             .setType(ColumnDictionary.Item(strColumn))
@@ -207,16 +207,16 @@ Partial Public Class frmList
                     Else
                         ' Columns with no saved output entry start unchecked, with choices built
                         ' from the type alone and every setting blank.
-                        objRow.Cells(0).Value = False
-                        With CType(objRow.Cells(2), clsDataGridViewGroupByComboBoxCell)
+                        objRow.Cells(COLUMN_CHECK).Value = False
+                        With CType(objRow.Cells(COLUMN_GROUP), clsDataGridViewGroupByComboBoxCell)
                             .setType(ColumnDictionary.Item(strColumn), "")
                         End With
-                        objRow.Cells(2).Value = ""
-                        objRow.Cells(3).Value = ""
-                        With CType(objRow.Cells(4), clsDataGridViewUserDateComboBoxCell)
+                        objRow.Cells(COLUMN_GROUP).Value = ""
+                        objRow.Cells(COLUMN_LEN).Value = ""
+                        With CType(objRow.Cells(COLUMN_USER_TYPE), clsDataGridViewUserDateComboBoxCell)
                             .setType(ColumnDictionary.Item(strColumn))
                         End With
-                        objRow.Cells(4).Value = ""
+                        objRow.Cells(COLUMN_USER_TYPE).Value = ""
                     End If
 
                     '------------------------------------------------------
@@ -653,18 +653,18 @@ Partial Public Class frmList
             If btnGroup.Text = My.Resources.FormParts.BUTTON_GROUPBY_SET Then
 
                 For Each row In grdColumn.Rows
-                    If row.Cells(0).Value = True Then
-                        row.Cells(2).Value = _
+                    If row.Cells(COLUMN_CHECK).Value = True Then
+                        row.Cells(COLUMN_GROUP).Value = _
                                 My.Resources.FormParts.COMBO_GROUPBY_ALL
                     Else
-                        row.Cells(2).Value = ""
+                        row.Cells(COLUMN_GROUP).Value = ""
                     End If
                 Next
                 btnGroup.Text = My.Resources.FormParts.BUTTON_GROUPBY_UNSET
             Else
                 'ƒOƒ‹[ƒvŒ¤‰ğœ
                 For Each row In grdColumn.Rows
-                    row.Cells(2).Value = ""
+                    row.Cells(COLUMN_GROUP).Value = ""
                 Next
                 btnGroup.Text = My.Resources.FormParts.BUTTON_GROUPBY_SET
             End If
@@ -691,7 +691,7 @@ Partial Public Class frmList
 
         ' Columns that cannot be output keep their locked, unchecked box.
         For i = 0 To grdColumn.Rows.Count - 1
-            If grdColumn.Rows(i).Cells(0).ReadOnly = False Then grdColumn.Rows(i).Cells(0).Value = True
+            If grdColumn.Rows(i).Cells(COLUMN_CHECK).ReadOnly = False Then grdColumn.Rows(i).Cells(COLUMN_CHECK).Value = True
         Next
         enabledButton(False)
     End Sub
@@ -703,7 +703,7 @@ Partial Public Class frmList
         Dim i As Integer
 
         For i = 0 To grdColumn.Rows.Count - 1
-            grdColumn.Rows(i).Cells(0).Value = False
+            grdColumn.Rows(i).Cells(COLUMN_CHECK).Value = False
         Next
         enabledButton(False)
     End Sub
@@ -734,8 +734,8 @@ Partial Public Class frmList
                 ' A cell Value of Nothing compares as False here, so an unset box counts as
                 ' unchecked. The button text returns to BUTTON_GROUPBY_SET when no checked column
                 ' has a group. This handler never sets it to BUTTON_GROUPBY_UNSET.
-                If row.Cells(0).Value = True _
-                  AndAlso CType(row.Cells(2).Value, String) <> "" Then
+                If row.Cells(COLUMN_CHECK).Value = True _
+                  AndAlso CType(row.Cells(COLUMN_GROUP).Value, String) <> "" Then
 
                     blnGroup = True
                     Exit For
@@ -749,14 +749,14 @@ Partial Public Class frmList
             '   -----------------------------------------
             '   ƒ†[ƒU’è‹`Œ^ƒŠƒXƒg•ÏX
             '   -----------------------------------------
-            If e.ColumnIndex = 4 AndAlso e.RowIndex >= 0 Then
+            If e.ColumnIndex = COLUMN_USER_TYPE AndAlso e.RowIndex >= 0 Then
                 row = grdColumn.Rows(e.RowIndex)
                 Dim strType As String = ""
-                If row.Cells(4).Value IsNot Nothing Then
-                    strType = CType(row.Cells(4).Value, String)
+                If row.Cells(COLUMN_USER_TYPE).Value IsNot Nothing Then
+                    strType = CType(row.Cells(COLUMN_USER_TYPE).Value, String)
                 End If
 
-                CType(row.Cells(2), clsDataGridViewGroupByComboBoxCell).changeType(strType)
+                CType(row.Cells(COLUMN_GROUP), clsDataGridViewGroupByComboBoxCell).changeType(strType)
 
                 row = Nothing
 
@@ -810,7 +810,7 @@ Partial Public Class frmList
         End If
 
         Try
-            If e.ColumnIndex = 2 Then
+            If e.ColumnIndex = COLUMN_GROUP Then
                 ' Entering the group column sends F4 so its drop-down opens at once. A failure to
                 ' send the key is ignored.
                 My.Computer.Keyboard.SendKeys("{F4}", False)

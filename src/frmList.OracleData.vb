@@ -39,10 +39,10 @@ Partial Public Class frmList
                 ' matters for columns grouped by fiscal year, half or quarter.
                 For Each row As DataGridViewRow In grdColumn.Rows
 
-                    If CStr(row.Cells(1).Value) = outputColumn Then
-                        If CStr(row.Cells(2).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_YEAR OrElse _
-                           CStr(row.Cells(2).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_HALF OrElse _
-                           CStr(row.Cells(2).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_QUARTER Then
+                    If CStr(row.Cells(COLUMN_NAME).Value) = outputColumn Then
+                        If CStr(row.Cells(COLUMN_GROUP).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_YEAR OrElse _
+                           CStr(row.Cells(COLUMN_GROUP).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_HALF OrElse _
+                           CStr(row.Cells(COLUMN_GROUP).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_QUARTER Then
                             ' The closing month must be 1 to 12, because all fiscal range
                             ' arithmetic below assumes it. Outside that range the function returns
                             ' Nothing without a message.
@@ -69,50 +69,50 @@ Partial Public Class frmList
 
                 For Each row As DataGridViewRow In grdColumn.Rows
 
-                    If CStr(row.Cells(1).Value) = outputColumn Then
+                    If CStr(row.Cells(COLUMN_NAME).Value) = outputColumn Then
                         ' Plain grouping uses the column itself as its own GROUP BY expression.
-                        If CStr(row.Cells(2).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_ALL Then
+                        If CStr(row.Cells(COLUMN_GROUP).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_ALL Then
                             outputColumnList = outputColumnList & outputColumn
                             groupByColumnDic.Add(outputColumn, outputColumn)
                             selectOutputColumn += 1
-                        ElseIf CStr(row.Cells(2).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_SUM Then
+                        ElseIf CStr(row.Cells(COLUMN_GROUP).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_SUM Then
                             ' Aggregates are aliased with the quoted column name so the result
                             ' column keeps that name. They are not added to GROUP BY.
                             outputColumnList = outputColumnList & "SUM(" & outputColumn & ") " & """" & outputColumn & """"
                             selectOutputColumn += 1
-                        ElseIf CStr(row.Cells(2).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_MAX Then
+                        ElseIf CStr(row.Cells(COLUMN_GROUP).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_MAX Then
                             outputColumnList = outputColumnList & "MAX(" & outputColumn & ") " & """" & outputColumn & """"
                             selectOutputColumn += 1
-                        ElseIf CStr(row.Cells(2).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_MIN Then
+                        ElseIf CStr(row.Cells(COLUMN_GROUP).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_MIN Then
                             outputColumnList = outputColumnList & "MIN(" & outputColumn & ") " & """" & outputColumn & """"
                             selectOutputColumn += 1
-                        ElseIf CStr(row.Cells(2).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_AVERAGE Then
+                        ElseIf CStr(row.Cells(COLUMN_GROUP).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_AVERAGE Then
                             outputColumnList = outputColumnList & "AVG(" & outputColumn & ") " & """" & outputColumn & """"
                             selectOutputColumn += 1
-                        ElseIf CStr(row.Cells(2).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_DATA_COUNT Then
+                        ElseIf CStr(row.Cells(COLUMN_GROUP).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_DATA_COUNT Then
                             outputColumnList = outputColumnList & "COUNT(" & outputColumn & ") " & """" & outputColumn & """"
                             selectOutputColumn += 1
-                        ElseIf CStr(row.Cells(2).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_YYYYMMDD Then
+                        ElseIf CStr(row.Cells(COLUMN_GROUP).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_YYYYMMDD Then
                             Dim strGroupByValue As String = ""
 
                             ' An empty date format means a native DATE column, read through
                             ' TO_CHAR. The text formats cut the wanted prefix with SUBSTRB.
-                            If row.Cells(4).Value Is Nothing OrElse
-                               CStr(row.Cells(4).Value) = "" Then
+                            If row.Cells(COLUMN_USER_TYPE).Value Is Nothing OrElse
+                               CStr(row.Cells(COLUMN_USER_TYPE).Value) = "" Then
                                 strGroupByValue = "TO_CHAR(" & outputColumn & ", 'YYYY/MM/DD')"
-                            ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD AndAlso _
+                            ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD AndAlso _
                                    clsDataTypeJudge.isNumericToDate(Me.ColumnDictionary.Item(outputColumn)) = True Then
                                 strGroupByValue = "SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 8)"
-                            ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD Then
+                            ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD Then
                                 strGroupByValue = "SUBSTRB(" & outputColumn & ", 1, 8)"
-                            ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD Then
+                            ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD Then
                                 ' Day prefixes are 8 characters for YYYYMMDD, 10 for YYYY/MM/DD, 6
                                 ' for YYMMDD and 8 for YY/MM/DD. For example, '2011/02/15' keeps
                                 ' all 10 characters.
                                 strGroupByValue = "SUBSTRB(" & outputColumn & ", 1, 10)"
-                            ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD Then
+                            ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD Then
                                 strGroupByValue = "SUBSTRB(" & outputColumn & ", 1, 6)"
-                            ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
+                            ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
                                 strGroupByValue = "SUBSTRB(" & outputColumn & ", 1, 8)"
                             End If
 
@@ -123,25 +123,25 @@ Partial Public Class frmList
                                 groupByColumnDic.Add(outputColumn, strGroupByValue)
                                 selectOutputColumn += 1
                             End If
-                        ElseIf CStr(row.Cells(2).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_YYYYMM Then
+                        ElseIf CStr(row.Cells(COLUMN_GROUP).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_YYYYMM Then
                             Dim strGroupByValue As String = ""
 
-                            If row.Cells(4).Value Is Nothing OrElse
-                               CStr(row.Cells(4).Value) = "" Then
+                            If row.Cells(COLUMN_USER_TYPE).Value Is Nothing OrElse
+                               CStr(row.Cells(COLUMN_USER_TYPE).Value) = "" Then
                                 strGroupByValue = "TO_CHAR(" & outputColumn & ", 'YYYY/MM')"
-                            ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD AndAlso _
+                            ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD AndAlso _
                                    clsDataTypeJudge.isNumericToDate(Me.ColumnDictionary.Item(outputColumn)) = True Then
                                 strGroupByValue = "SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 6)"
-                            ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD Then
+                            ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD Then
                                 ' Month prefixes are 6 for YYYYMMDD, 7 for YYYY/MM/DD, 4 for
                                 ' YYMMDD and 5 for YY/MM/DD. For example, '2011/02/15' becomes
                                 ' '2011/02'.
                                 strGroupByValue = "SUBSTRB(" & outputColumn & ", 1, 6)"
-                            ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD Then
+                            ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD Then
                                 strGroupByValue = "SUBSTRB(" & outputColumn & ", 1, 7)"
-                            ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD Then
+                            ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD Then
                                 strGroupByValue = "SUBSTRB(" & outputColumn & ", 1, 4)"
-                            ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
+                            ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
                                 strGroupByValue = "SUBSTRB(" & outputColumn & ", 1, 5)"
                             End If
 
@@ -150,24 +150,24 @@ Partial Public Class frmList
                                 groupByColumnDic.Add(outputColumn, strGroupByValue)
                                 selectOutputColumn += 1
                             End If
-                        ElseIf CStr(row.Cells(2).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_YYYY Then
+                        ElseIf CStr(row.Cells(COLUMN_GROUP).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_YYYY Then
                             Dim strGroupByValue As String = ""
 
-                            If row.Cells(4).Value Is Nothing OrElse
-                               CStr(row.Cells(4).Value) = "" Then
+                            If row.Cells(COLUMN_USER_TYPE).Value Is Nothing OrElse
+                               CStr(row.Cells(COLUMN_USER_TYPE).Value) = "" Then
                                 strGroupByValue = "TO_CHAR(" & outputColumn & ", 'YYYY')"
-                            ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD AndAlso _
+                            ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD AndAlso _
                                    clsDataTypeJudge.isNumericToDate(Me.ColumnDictionary.Item(outputColumn)) = True Then
                                 ' In the year grouping, the YYYYMMDD format also needs the column
                                 ' to be judged numeric or text. Otherwise no branch matches.
                                 strGroupByValue = "SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 4)"
-                            ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD AndAlso _
+                            ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD AndAlso _
                                    clsDataTypeJudge.isTextToDate(Me.ColumnDictionary.Item(outputColumn)) = True Then
                                 strGroupByValue = "SUBSTRB(" & outputColumn & ", 1, 4)"
-                            ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD Then
+                            ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD Then
                                 strGroupByValue = "SUBSTRB(" & outputColumn & ", 1, 4)"
-                            ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD OrElse _
-                                   CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
+                            ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD OrElse _
+                                   CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
                                 strGroupByValue = "SUBSTRB(" & outputColumn & ", 1, 2)"
                             End If
 
@@ -176,7 +176,7 @@ Partial Public Class frmList
                                 groupByColumnDic.Add(outputColumn, strGroupByValue)
                                 selectOutputColumn += 1
                             End If
-                        ElseIf CStr(row.Cells(2).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_YEAR Then
+                        ElseIf CStr(row.Cells(COLUMN_GROUP).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_YEAR Then
                             ' For the fiscal year, months 1 up to the closing month belong to the
                             ' fiscal year that began the previous calendar year. Later months keep
                             ' their calendar year. With closing month 3, February of year N gives
@@ -191,15 +191,15 @@ Partial Public Class frmList
                             End If
 
                             Dim groupByValue As String = ""
-                            If row.Cells(4).Value Is Nothing OrElse
-                               CStr(row.Cells(4).Value) = "" Then
+                            If row.Cells(COLUMN_USER_TYPE).Value Is Nothing OrElse
+                               CStr(row.Cells(COLUMN_USER_TYPE).Value) = "" Then
                                 groupByValue = "(CASE " & _
                                                "WHEN " & outputColumn & " Is NULL THEN NULL " & _
                                                "WHEN EXTRACT(MONTH FROM " & outputColumn & ") BETWEEN 1 AND " & CStr(yBaseMonth) & " THEN EXTRACT(YEAR FROM " & outputColumn & ") - 1 " & _
                                                "WHEN EXTRACT(MONTH FROM " & outputColumn & ") BETWEEN " & CStr(yBaseMonth + 1) & " AND 12 THEN EXTRACT(YEAR FROM " & outputColumn & ") " & _
                                                "ELSE NULL " & _
                                                "END)"
-                            ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD AndAlso _
+                            ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD AndAlso _
                                    clsDataTypeJudge.isNumericToDate(Me.ColumnDictionary.Item(outputColumn)) = True Then
                                 ' Numeric date columns are turned into text first. The month is
                                 ' read from positions 5-6, only when the text is at least 6 bytes
@@ -210,10 +210,10 @@ Partial Public Class frmList
                                                "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", 'FM99999999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth + 1) & "' AND '12') THEN SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 4) " & _
                                                "ELSE TO_CHAR(" & outputColumn & ", 'FM99999999') " & _
                                                "END)"
-                            ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD OrElse _
-                                   CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD OrElse _
-                                   CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD OrElse _
-                                   CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
+                            ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD OrElse _
+                                   CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD OrElse _
+                                   CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD OrElse _
+                                   CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
                                 ' lengthBase is the shortest value that holds the month,
                                 ' sectionBase is where the two-digit month starts, and yearBase is
                                 ' the number of year characters. The default fits YYYYMMDD: month
@@ -225,15 +225,15 @@ Partial Public Class frmList
                                     Dim sectionBase As String = "5"
                                     Dim yearBase As String = "4"
 
-                                    If CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD Then
+                                    If CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD Then
                                         lengthBase = "7"
                                         sectionBase = "6"
                                         yearBase = "4"
-                                    ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD Then
+                                    ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD Then
                                         lengthBase = "4"
                                         sectionBase = "3"
                                         yearBase = "2"
-                                    ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
+                                    ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
                                         lengthBase = "5"
                                         sectionBase = "4"
                                         yearBase = "2"
@@ -258,7 +258,7 @@ Partial Public Class frmList
                                 groupByColumnDic.Add(outputColumn, groupByValue)
                                 selectOutputColumn += 1
                             End If
-                        ElseIf CStr(row.Cells(2).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_HALF Then
+                        ElseIf CStr(row.Cells(COLUMN_GROUP).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_HALF Then
                             ' Half-year and quarter ranges start from the first month of the
                             ' fiscal year, one after the closing month, wrapped into 1 to 12.
                             ' Closing month 3 gives 4, and closing month 12 gives 1.
@@ -269,8 +269,8 @@ Partial Public Class frmList
                             End If
 
                             Dim groupByValue As String = ""
-                            If row.Cells(4).Value Is Nothing OrElse
-                               CStr(row.Cells(4).Value) = "" Then
+                            If row.Cells(COLUMN_USER_TYPE).Value Is Nothing OrElse
+                               CStr(row.Cells(COLUMN_USER_TYPE).Value) = "" Then
                                 ' Months from the start month up to 12 are labelled with their own
                                 ' calendar year. Earlier months belong to the fiscal year that
                                 ' began the year before, so they take the year minus one. A bound
@@ -288,7 +288,7 @@ Partial Public Class frmList
                                                "WHEN EXTRACT(MONTH FROM " & outputColumn & ") BETWEEN " & CStr(yBaseMonth - 6) & " AND " & CStr(yBaseMonth - 1) & " THEN CONCAT(TO_CHAR(EXTRACT(YEAR FROM " & outputColumn & ") - 1, '9999'), '/2H') " & _
                                                "ELSE NULL " & _
                                                "END)"
-                            ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD AndAlso _
+                            ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD AndAlso _
                                    clsDataTypeJudge.isNumericToDate(Me.ColumnDictionary.Item(outputColumn)) = True Then
                                 ' In the text variants the bounds are compared as two-character
                                 ' strings, so String.Format pads them. An out-of-range bound still
@@ -302,24 +302,24 @@ Partial Public Class frmList
                                                "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", 'FM99999999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth - 6) & "' AND '" & String.Format("{0:00}", yBaseMonth - 1) & "') THEN CONCAT(TO_CHAR(TO_NUMBER(SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 4), '9999') - 1, 'FM9999'), '/2H') " & _
                                                "ELSE TO_CHAR(" & outputColumn & ", 'FM99999999') " & _
                                                "END)"
-                            ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD OrElse _
-                                   CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD OrElse _
-                                   CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD OrElse _
-                                   CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
+                            ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD OrElse _
+                                   CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD OrElse _
+                                   CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD OrElse _
+                                   CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
                                 If clsDataTypeJudge.isTextToDate(Me.ColumnDictionary.Item(outputColumn)) = True Then
                                     Dim lengthBase As String = "6"
                                     Dim sectionBase As String = "5"
                                     Dim yearBase As String = "4"
 
-                                    If CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD Then
+                                    If CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD Then
                                         lengthBase = "7"
                                         sectionBase = "6"
                                         yearBase = "4"
-                                    ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD Then
+                                    ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD Then
                                         lengthBase = "4"
                                         sectionBase = "3"
                                         yearBase = "2"
-                                    ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
+                                    ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
                                         lengthBase = "5"
                                         sectionBase = "4"
                                         yearBase = "2"
@@ -361,7 +361,7 @@ Partial Public Class frmList
                                 groupByColumnDic.Add(outputColumn, groupByValue)
                                 selectOutputColumn += 1
                             End If
-                        ElseIf CStr(row.Cells(2).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_QUARTER Then
+                        ElseIf CStr(row.Cells(COLUMN_GROUP).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_QUARTER Then
                             Dim yBaseMonth As Integer = CInt(Me.numAccountsMonth.Value) + 1
 
                             If yBaseMonth > 12 Then
@@ -369,8 +369,8 @@ Partial Public Class frmList
                             End If
 
                             Dim groupByValue As String = ""
-                            If row.Cells(4).Value Is Nothing OrElse
-                               CStr(row.Cells(4).Value) = "" Then
+                            If row.Cells(COLUMN_USER_TYPE).Value Is Nothing OrElse
+                               CStr(row.Cells(COLUMN_USER_TYPE).Value) = "" Then
                                 ' The eight ranges split months the same way as the half-years:
                                 ' the current year covers the start month up to 12, and the
                                 ' previous year covers 1 up to the start month minus 1. With start
@@ -390,7 +390,7 @@ Partial Public Class frmList
                                                "WHEN EXTRACT(MONTH FROM " & outputColumn & ") BETWEEN " & CStr(yBaseMonth - 3) & " AND " & CStr(yBaseMonth - 1) & " THEN CONCAT(TO_CHAR(EXTRACT(YEAR FROM " & outputColumn & ") - 1, '9999'), '/4Q') " & _
                                                "ELSE NULL " & _
                                                "END)"
-                            ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD AndAlso _
+                            ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD AndAlso _
                                    clsDataTypeJudge.isNumericToDate(Me.ColumnDictionary.Item(outputColumn)) = True Then
                                 groupByValue = "(CASE " & _
                                                "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", 'FM99999999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth) & "' AND '" & String.Format("{0:00}", yBaseMonth + 2) & "') THEN CONCAT(SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 4), '/1Q') " & _
@@ -403,24 +403,24 @@ Partial Public Class frmList
                                                "WHEN (LENGTHB(TO_CHAR(" & outputColumn & ", 'FM99999999')) >= 6) AND (SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 5, 2) BETWEEN '" & String.Format("{0:00}", yBaseMonth - 3) & "' AND '" & String.Format("{0:00}", yBaseMonth - 1) & "') THEN CONCAT(TO_CHAR(TO_NUMBER(SUBSTRB(TO_CHAR(" & outputColumn & ", 'FM99999999'), 1, 4), '9999') - 1, 'FM9999'), '/4Q') " & _
                                                "ELSE TO_CHAR(" & outputColumn & ", 'FM99999999') " & _
                                                "END)"
-                            ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD OrElse _
-                                   CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD OrElse _
-                                   CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD OrElse _
-                                   CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
+                            ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD OrElse _
+                                   CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD OrElse _
+                                   CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD OrElse _
+                                   CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
                                 If clsDataTypeJudge.isTextToDate(Me.ColumnDictionary.Item(outputColumn)) = True Then
                                     Dim lengthBase As String = "6"
                                     Dim sectionBase As String = "5"
                                     Dim yearBase As String = "4"
 
-                                    If CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD Then
+                                    If CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD Then
                                         lengthBase = "7"
                                         sectionBase = "6"
                                         yearBase = "4"
-                                    ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD Then
+                                    ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD Then
                                         lengthBase = "4"
                                         sectionBase = "3"
                                         yearBase = "2"
-                                    ElseIf CStr(row.Cells(4).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
+                                    ElseIf CStr(row.Cells(COLUMN_USER_TYPE).Value) = clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
                                         lengthBase = "5"
                                         sectionBase = "4"
                                         yearBase = "2"
@@ -477,13 +477,13 @@ Partial Public Class frmList
                                 groupByColumnDic.Add(outputColumn, groupByValue)
                                 selectOutputColumn += 1
                             End If
-                        ElseIf CStr(row.Cells(2).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_TOP Then
+                        ElseIf CStr(row.Cells(COLUMN_GROUP).Value) = clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_TOP Then
                             Dim topNumber As Integer = 0
 
                             Try
-                                ' Cells(3) holds the number of leading characters. A value that
+                                ' Cells(COLUMN_LEN) holds the number of leading characters. A value that
                                 ' cannot be converted counts as 0.
-                                topNumber = CInt(row.Cells(3).Value)
+                                topNumber = CInt(row.Cells(COLUMN_LEN).Value)
                             Catch ex As Exception
                                 topNumber = 0
                             End Try
@@ -494,10 +494,10 @@ Partial Public Class frmList
                                 MsgBox(My.Resources.Message.GROUPBY_LENGTH_NOT_SET, MsgBoxStyle.Information, My.Resources.FormParts.FORM_LIST_CAPTION)
                                 With Me.grdColumn
                                     .Focus()
-                                    .FirstDisplayedCell = row.Cells(0)
+                                    .FirstDisplayedCell = row.Cells(COLUMN_CHECK)
                                     .ClearSelection()
-                                    row.Cells(3).Selected = True
-                                    .CurrentCell = row.Cells(3)
+                                    row.Cells(COLUMN_LEN).Selected = True
+                                    .CurrentCell = row.Cells(COLUMN_LEN)
                                 End With
                                 Exit Function
                             Else
@@ -505,7 +505,7 @@ Partial Public Class frmList
                                 ' Numeric columns are turned into text before cutting. SUBSTRB
                                 ' counts bytes, so a length of 3 keeps 'ABC' from 'ABCDE' but
                                 ' fewer characters of multibyte text.
-                                If clsDataTypeJudge.isGroupByNumeric(Me.ColumnDictionary.Item(outputColumn), CStr(row.Cells(4).Value)) Then
+                                If clsDataTypeJudge.isGroupByNumeric(Me.ColumnDictionary.Item(outputColumn), CStr(row.Cells(COLUMN_USER_TYPE).Value)) Then
                                     groupByValue = "SUBSTRB(TO_CHAR(" & outputColumn & "), 1, " & topNumber & ")"
                                 Else
                                     groupByValue = "SUBSTRB(" & outputColumn & ", 1, " & topNumber & ")"
@@ -526,7 +526,7 @@ Partial Public Class frmList
                         End If
                         ' Only the first grid row whose name matches the output column is used.
                         Exit For
-                    End If 'CStr(row.Cells(1).Value) = outputColumn
+                    End If 'CStr(row.Cells(COLUMN_NAME).Value) = outputColumn
                 Next 'row As DataGridViewRow In grdColumn.Rows
             Next 'outputColumn As String In argOutputColumnNameList
 
@@ -543,15 +543,15 @@ Partial Public Class frmList
                 'checkboxがチェックされているカラムのグルーピング設定がなしの場合にメッセージを表示する
                 For Each row As DataGridViewRow In grdColumn.Rows
 
-                    If row.Cells(0).Value = True AndAlso
-                       CStr(row.Cells(2).Value) = "" Then
+                    If row.Cells(COLUMN_CHECK).Value = True AndAlso
+                       CStr(row.Cells(COLUMN_GROUP).Value) = "" Then
                         MsgBox(My.Resources.Message.GROUPBY_NOT_SET, MsgBoxStyle.Information, My.Resources.FormParts.FORM_LIST_CAPTION)
                         With Me.grdColumn
                             .Focus()
-                            .FirstDisplayedCell = row.Cells(0)
+                            .FirstDisplayedCell = row.Cells(COLUMN_CHECK)
                             .ClearSelection()
-                            row.Cells(2).Selected = True
-                            .CurrentCell = row.Cells(2)
+                            row.Cells(COLUMN_GROUP).Selected = True
+                            .CurrentCell = row.Cells(COLUMN_GROUP)
                         End With
                         Exit Function
                     End If

@@ -23,12 +23,12 @@ Partial Public Class frmList
             '時間単位集約チェック
             For Each GetOutputColumnName As String In argOutputColumnNameList
                 For Each OutputDataRow As DataGridViewRow In grdColumn.Rows
-                    If CType(OutputDataRow.Cells(1).Value, String) = GetOutputColumnName Then
-                        If CType(OutputDataRow.Cells(2).Value, String) = _
+                    If CType(OutputDataRow.Cells(COLUMN_NAME).Value, String) = GetOutputColumnName Then
+                        If CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                             clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_YEAR OrElse _
-                            CType(OutputDataRow.Cells(2).Value, String) = _
+                            CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                             clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_HALF OrElse _
-                            CType(OutputDataRow.Cells(2).Value, String) = _
+                            CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                             clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_QUARTER Then
                             If Convert.ToInt32(numAccountsMonth.Value) < 1 OrElse _
                                 Convert.ToInt32(numAccountsMonth.Value) > 12 Then
@@ -46,27 +46,27 @@ Partial Public Class frmList
                     SelectStr += ", "
                 End If
                 For Each OutputDataRow As DataGridViewRow In grdColumn.Rows
-                    If CType(OutputDataRow.Cells(1).Value, String) = GetOutputColumnName Then
+                    If CType(OutputDataRow.Cells(COLUMN_NAME).Value, String) = GetOutputColumnName Then
                         If Me.ColumnDictionary.ContainsKey(GetOutputColumnName) AndAlso _
                            clsDataTypeJudge.isSearchItemTime(Me.ColumnDictionary(GetOutputColumnName), "") Then
                             '日付時刻型あるいは日付型の場合
-                            If CType(OutputDataRow.Cells(2).Value, String) = _
+                            If CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_ALL Then
                                 '全行
                                 SelectStr += "Convert(varchar, [" + GetOutputColumnName + "]) AS [" + GetOutputColumnName + "]"
                                 OutputCriteria.Add(GetOutputColumnName, "Convert(varchar, [" + GetOutputColumnName + "])")
                                 CountItemCount += 1
-                            ElseIf CType(OutputDataRow.Cells(2).Value, String) = _
+                            ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_MAX Then
                                 '最大値
                                 SelectStr += "Convert(varchar, Max([" + GetOutputColumnName + "])) AS [" + GetOutputColumnName + "]"
                                 CountItemCount += 1
-                            ElseIf CType(OutputDataRow.Cells(2).Value, String) = _
+                            ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_MIN Then
                                 '最小値
                                 SelectStr += "Convert(varchar, Min([" + GetOutputColumnName + "])) AS [" + GetOutputColumnName + "]"
                                 CountItemCount += 1
-                            ElseIf CType(OutputDataRow.Cells(2).Value, String) = _
+                            ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_DATA_COUNT Then
                                  'カウント
                                 SelectStr += "Count([" + GetOutputColumnName + "]) AS [" + GetOutputColumnName + "]"
@@ -76,7 +76,7 @@ Partial Public Class frmList
                             End If
                         Else
                             '数値型あるいは文字列型の場合
-                            If CType(OutputDataRow.Cells(2).Value, String) = _
+                            If CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_ALL Then
                                 '全行
                                 If Me.ColumnDictionary.ContainsKey(GetOutputColumnName) AndAlso _
@@ -94,12 +94,12 @@ Partial Public Class frmList
                                     OutputCriteria.Add(GetOutputColumnName, "[" + GetOutputColumnName + "]")
                                 End If
                                 CountItemCount += 1
-                            ElseIf CType(OutputDataRow.Cells(2).Value, String) = _
+                            ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_SUM Then
                                 '合計
                                 SelectStr += "Sum([" + GetOutputColumnName + "]) AS [" + GetOutputColumnName + "]"
                                 CountItemCount += 1
-                            ElseIf CType(OutputDataRow.Cells(2).Value, String) = _
+                            ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_MAX Then
                                 '最大値
                                 If Me.ColumnDictionary.ContainsKey(GetOutputColumnName) AndAlso _
@@ -114,7 +114,7 @@ Partial Public Class frmList
                                     SelectStr += "Max([" + GetOutputColumnName + "]) AS [" + GetOutputColumnName + "]"
                                 End If
                                 CountItemCount += 1
-                            ElseIf CType(OutputDataRow.Cells(2).Value, String) = _
+                            ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_MIN Then
                                 '最小値
                                 If Me.ColumnDictionary.ContainsKey(GetOutputColumnName) AndAlso _
@@ -129,34 +129,34 @@ Partial Public Class frmList
                                     SelectStr += "Min([" + GetOutputColumnName + "]) AS [" + GetOutputColumnName + "]"
                                 End If
                                 CountItemCount += 1
-                            ElseIf CType(OutputDataRow.Cells(2).Value, String) = _
+                            ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_AVERAGE Then
                                 '平均
                                 SelectStr += "Avg([" + GetOutputColumnName + "]) AS [" + GetOutputColumnName + "]"
                                 CountItemCount += 1
-                            ElseIf CType(OutputDataRow.Cells(2).Value, String) = _
+                            ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_DATA_COUNT Then
                                  'カウント
                                 SelectStr += "Count([" + GetOutputColumnName + "]) AS [" + GetOutputColumnName + "]"
                                 CountItemCount += 1
-                            ElseIf CType(OutputDataRow.Cells(2).Value, String) = _
+                            ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_YYYYMMDD Then
                                 '年月日
                                 Dim SearchCriteria As String = ""
 
-                                If OutputDataRow.Cells(4).Value Is Nothing OrElse _
-                                    CType(OutputDataRow.Cells(4).Value, String) = "" Then
+                                If OutputDataRow.Cells(COLUMN_USER_TYPE).Value Is Nothing OrElse _
+                                    CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = "" Then
                                     SearchCriteria = "Convert(varchar, [" + GetOutputColumnName + "], 111)"
-                                ElseIf CType(OutputDataRow.Cells(4).Value, String) = _
+                                ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD Then
                                     SearchCriteria = "Left(Convert(varchar, [" + GetOutputColumnName + "]), 8)"
-                                ElseIf CType(OutputDataRow.Cells(4).Value, String) = _
+                                ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD Then
                                     SearchCriteria = "Left([" + GetOutputColumnName + "], 10)"
-                                ElseIf CType(OutputDataRow.Cells(4).Value, String) = _
+                                ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD Then
                                     SearchCriteria = "Left([" + GetOutputColumnName + "], 6)"
-                                ElseIf CType(OutputDataRow.Cells(4).Value, String) = _
+                                ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
                                     SearchCriteria = "Left([" + GetOutputColumnName + "], 8)"
                                 End If
@@ -166,25 +166,25 @@ Partial Public Class frmList
                                     OutputCriteria.Add(GetOutputColumnName, SearchCriteria)
                                     CountItemCount += 1
                                 End If
-                            ElseIf CType(OutputDataRow.Cells(2).Value, String) = _
+                            ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_YYYYMM Then
                                 'YYYY年MM月
                                 Dim SearchCriteria As String = ""
 
-                                If OutputDataRow.Cells(4).Value Is Nothing OrElse _
-                                    CType(OutputDataRow.Cells(4).Value, String) = "" Then
+                                If OutputDataRow.Cells(COLUMN_USER_TYPE).Value Is Nothing OrElse _
+                                    CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = "" Then
                                     'フォーマット未指定
                                     SearchCriteria = "Left(Convert(varchar, [" + GetOutputColumnName + "], 111), 7)"
-                                ElseIf CType(OutputDataRow.Cells(4).Value, String) = _
+                                ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD Then
                                     SearchCriteria = "Left(Convert(varchar, [" + GetOutputColumnName + "]), 6)"
-                                ElseIf CType(OutputDataRow.Cells(4).Value, String) = _
+                                ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD Then
                                     SearchCriteria = "Left([" + GetOutputColumnName + "], 7)"
-                                ElseIf CType(OutputDataRow.Cells(4).Value, String) = _
+                                ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD Then
                                     SearchCriteria = "Left([" + GetOutputColumnName + "], 4)"
-                                ElseIf CType(OutputDataRow.Cells(4).Value, String) = _
+                                ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
                                     SearchCriteria = "Left([" + GetOutputColumnName + "], 5)"
                                 End If
@@ -194,24 +194,24 @@ Partial Public Class frmList
                                     OutputCriteria.Add(GetOutputColumnName, SearchCriteria)
                                     CountItemCount += 1
                                 End If
-                            ElseIf CType(OutputDataRow.Cells(2).Value, String) = _
+                            ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_YYYY Then
                                 'YYYY年
                                 Dim SearchCriteria As String = ""
 
-                                If OutputDataRow.Cells(4).Value Is Nothing OrElse _
-                                    CType(OutputDataRow.Cells(4).Value, String) = "" Then
+                                If OutputDataRow.Cells(COLUMN_USER_TYPE).Value Is Nothing OrElse _
+                                    CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = "" Then
                                     'フォーマット未指定
                                     SearchCriteria = "DatePart(year, [" + GetOutputColumnName + "])"
-                                ElseIf CType(OutputDataRow.Cells(4).Value, String) = _
+                                ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD Then
                                     SearchCriteria = "Left(Convert(varchar, [" + GetOutputColumnName + "]), 4)"
-                                ElseIf CType(OutputDataRow.Cells(4).Value, String) = _
+                                ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD Then
                                     SearchCriteria = "Left([" + GetOutputColumnName + "], 4)"
-                                ElseIf CType(OutputDataRow.Cells(4).Value, String) = _
+                                ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD OrElse _
-                                    CType(OutputDataRow.Cells(4).Value, String) = _
+                                    CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
                                     SearchCriteria = "Left([" + GetOutputColumnName + "], 2)"
                                 End If
@@ -221,7 +221,7 @@ Partial Public Class frmList
                                     OutputCriteria.Add(GetOutputColumnName, SearchCriteria)
                                     CountItemCount += 1
                                 End If
-                            ElseIf CType(OutputDataRow.Cells(2).Value, String) = _
+                            ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_YEAR Then
                                 '年度
                                 Dim AccountsMonth As Integer = Convert.ToInt32(numAccountsMonth.Value)
@@ -230,13 +230,13 @@ Partial Public Class frmList
                                 End If
                                 Dim SearchCriteria As String = ""
 
-                                If OutputDataRow.Cells(4).Value Is Nothing OrElse _
-                                    CType(OutputDataRow.Cells(4).Value, String) = "" Then
+                                If OutputDataRow.Cells(COLUMN_USER_TYPE).Value Is Nothing OrElse _
+                                    CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = "" Then
                                     SearchCriteria = "(CASE WHEN DatePart(month, [" + GetOutputColumnName + "]) BETWEEN 1 AND " + AccountsMonth.ToString + _
                                         " THEN DatePart(year, [" + GetOutputColumnName + "]) - 1 WHEN DatePart(month, [" + _
                                     GetOutputColumnName + "]) BETWEEN " + (AccountsMonth + 1).ToString + " AND 12 THEN DatePart(year, [" + _
                                     GetOutputColumnName + "]) ELSE NULL END)"
-                                ElseIf CType(OutputDataRow.Cells(4).Value, String) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD Then
+                                ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD Then
                                     SearchCriteria = "(CASE WHEN " + _
                                         "(Len(Convert(varchar, [" & GetOutputColumnName & "])) >= 6) AND " + _
                                         "(Substring(Convert(varchar, [" & GetOutputColumnName & "]), 5, 2) BETWEEN '01' AND '" + String.Format("{0:00}", AccountsMonth) + "') " + _
@@ -246,22 +246,22 @@ Partial Public Class frmList
                                         GetOutputColumnName + "]), 5, 2) BETWEEN '" + String.Format("{0:00}", (AccountsMonth + 1)) + "' AND '12') " + _
                                         "THEN Left(Convert(varchar, [" + _
                                         GetOutputColumnName + "]), 4) ELSE Convert(varchar, [" + GetOutputColumnName + "]) END)"
-                                ElseIf CType(OutputDataRow.Cells(4).Value, String) = _
+                                ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD OrElse _
-                                    CType(OutputDataRow.Cells(4).Value, String) = _
+                                    CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD OrElse _
-                                    CType(OutputDataRow.Cells(4).Value, String) = _
+                                    CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
 
                                     Dim YY_LEN As String = "7"
                                     Dim MM_START As String = "6"
                                     Dim YY_LEN_MINUS_2 As String = "4"
-                                    If CType(OutputDataRow.Cells(4).Value, String) = _
+                                    If CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                         clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD Then
                                         YY_LEN = "4"
                                         MM_START = "3"
                                         YY_LEN_MINUS_2 = "2"
-                                    ElseIf CType(OutputDataRow.Cells(4).Value, String) = _
+                                    ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                         clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
                                         YY_LEN = "5"
                                         MM_START = "4"
@@ -288,7 +288,7 @@ Partial Public Class frmList
                                     OutputCriteria.Add(GetOutputColumnName, SearchCriteria)
                                     CountItemCount += 1
                                 End If
-                            ElseIf CType(OutputDataRow.Cells(2).Value, String) = _
+                            ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_HALF Then
                                 '年度半期
                                 Dim AccountsMonth As Integer = Convert.ToInt32(numAccountsMonth.Value) + 1
@@ -297,8 +297,8 @@ Partial Public Class frmList
                                 End If
                                 Dim SearchCriteria As String = ""
 
-                                If OutputDataRow.Cells(4).Value Is Nothing OrElse _
-                                    CType(OutputDataRow.Cells(4).Value, String) = "" Then
+                                If OutputDataRow.Cells(COLUMN_USER_TYPE).Value Is Nothing OrElse _
+                                    CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = "" Then
                                     SearchCriteria = "(CASE WHEN DatePart(month, [" + GetOutputColumnName + "]) BETWEEN " + AccountsMonth.ToString + " AND " + _
                                         (AccountsMonth + 5).ToString + " THEN Convert(varchar, DatePart(year, [" + GetOutputColumnName + "])) + '/1H' WHEN DatePart(month, [" + _
                                         GetOutputColumnName + "]) BETWEEN " + (AccountsMonth + 6).ToString + " AND 12 THEN Convert(varchar, DatePart(year, [" + _
@@ -307,7 +307,7 @@ Partial Public Class frmList
                                         GetOutputColumnName + "]) - 1) + '/1H' WHEN DatePart(month, [" + _
                                         GetOutputColumnName + "]) BETWEEN " + (AccountsMonth - 6).ToString + " AND " + (AccountsMonth - 1).ToString + " THEN Convert(varchar, DatePart(year, [" + _
                                         GetOutputColumnName + "]) - 1) + '/2H' ELSE NULL END)"
-                                ElseIf CType(OutputDataRow.Cells(4).Value, String) = _
+                                ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD Then
                                     SearchCriteria = "(CASE WHEN " + _
                                         "(Len(Convert(varchar, [" & GetOutputColumnName & "])) >= 6) AND " + _
@@ -326,22 +326,22 @@ Partial Public Class frmList
                                         GetOutputColumnName + "]), 5, 2) BETWEEN '" + String.Format("{0:00}", (AccountsMonth - 6)) + "' AND '" + String.Format("{0:00}", (AccountsMonth - 1)) + "') " + _
                                         "THEN Convert(varchar, Convert(int, Left(Convert(varchar, [" + _
                                         GetOutputColumnName + "]), 4)) - 1) + '/2H' ELSE Convert(varchar, [" + GetOutputColumnName + "]) END)"
-                                ElseIf CType(OutputDataRow.Cells(4).Value, String) = _
+                                ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD OrElse _
-                                    CType(OutputDataRow.Cells(4).Value, String) = _
+                                    CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD OrElse _
-                                    CType(OutputDataRow.Cells(4).Value, String) = _
+                                    CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
 
                                     Dim YY_LEN As String = "7"
                                     Dim MM_START As String = "6"
                                     Dim YY_LEN_MINUS_2 As String = "4"
-                                    If CType(OutputDataRow.Cells(4).Value, String) = _
+                                    If CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                         clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD Then
                                         YY_LEN = "4"
                                         MM_START = "3"
                                         YY_LEN_MINUS_2 = "2"
-                                    ElseIf CType(OutputDataRow.Cells(4).Value, String) = _
+                                    ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                         clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
                                         YY_LEN = "5"
                                         MM_START = "4"
@@ -379,7 +379,7 @@ Partial Public Class frmList
                                     OutputCriteria.Add(GetOutputColumnName, SearchCriteria)
                                     CountItemCount += 1
                                 End If
-                            ElseIf CType(OutputDataRow.Cells(2).Value, String) = _
+                            ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_QUARTER Then
                                 '年度四半期
                                 Dim AccountsMonth As Integer = Convert.ToInt32(numAccountsMonth.Value) + 1
@@ -388,8 +388,8 @@ Partial Public Class frmList
                                 End If
                                 Dim SearchCriteria As String = ""
 
-                                If OutputDataRow.Cells(4).Value Is Nothing OrElse _
-                                    CType(OutputDataRow.Cells(4).Value, String) = "" Then
+                                If OutputDataRow.Cells(COLUMN_USER_TYPE).Value Is Nothing OrElse _
+                                    CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = "" Then
                                     SearchCriteria = "(CASE WHEN DatePart(month, [" + GetOutputColumnName + "]) BETWEEN " + AccountsMonth.ToString + " AND " + _
                                         (AccountsMonth + 2).ToString + " THEN Convert(varchar, DatePart(year, [" + GetOutputColumnName + "])) + '/1Q' WHEN DatePart(month, [" + _
                                         GetOutputColumnName + "]) BETWEEN " + (AccountsMonth + 3).ToString + " AND " + (AccountsMonth + 5).ToString + " THEN Convert(varchar, DatePart(year, [" + _
@@ -405,7 +405,7 @@ Partial Public Class frmList
                                         GetOutputColumnName + "]) - 1) + '/3Q' WHEN DatePart(month, [" + _
                                         GetOutputColumnName + "]) BETWEEN " + (AccountsMonth - 3).ToString + " AND " + (AccountsMonth - 1).ToString + " THEN Convert(varchar, DatePart(year, [" + _
                                         GetOutputColumnName + "]) - 1) + '/4Q' ELSE NULL END)"
-                                ElseIf CType(OutputDataRow.Cells(4).Value, String) = _
+                                ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD Then
                                     SearchCriteria = "(CASE WHEN " + _
                                         "(Len(Convert(varchar, [" & GetOutputColumnName & "])) >= 6) AND " + _
@@ -441,22 +441,22 @@ Partial Public Class frmList
                                         "THEN Convert(varchar, Convert(int, Left(Convert(varchar, [" + _
                                         GetOutputColumnName + "]), 4)) - 1) + '/4Q' ELSE Convert(varchar, [" + _
                                         GetOutputColumnName + "]) END)"
-                                ElseIf CType(OutputDataRow.Cells(4).Value, String) = _
+                                ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD OrElse _
-                                    CType(OutputDataRow.Cells(4).Value, String) = _
+                                    CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD OrElse _
-                                    CType(OutputDataRow.Cells(4).Value, String) = _
+                                    CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
 
                                     Dim YY_LEN As String = "7"
                                     Dim MM_START As String = "6"
                                     Dim YY_LEN_MINUS_2 As String = "4"
-                                    If CType(OutputDataRow.Cells(4).Value, String) = _
+                                    If CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                         clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD Then
                                         YY_LEN = "4"
                                         MM_START = "3"
                                         YY_LEN_MINUS_2 = "2"
-                                    ElseIf CType(OutputDataRow.Cells(4).Value, String) = _
+                                    ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                         clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
                                         YY_LEN = "5"
                                         MM_START = "4"
@@ -516,13 +516,13 @@ Partial Public Class frmList
                                     OutputCriteria.Add(GetOutputColumnName, SearchCriteria)
                                     CountItemCount += 1
                                 End If
-                            ElseIf CType(OutputDataRow.Cells(2).Value, String) = _
+                            ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_TOP Then
                                 '指定文字数
                                 Dim TopLength As Integer = 0
 
                                 Try
-                                    TopLength = CType(OutputDataRow.Cells(3).Value, Integer)
+                                    TopLength = CType(OutputDataRow.Cells(COLUMN_LEN).Value, Integer)
                                 Catch ex As Exception
                                     TopLength = 0
                                 End Try
@@ -531,10 +531,10 @@ Partial Public Class frmList
                                        MsgBoxStyle.Information, My.Resources.FormParts.FORM_LIST_CAPTION)
                                     With grdColumn
                                         .Focus()
-                                        .FirstDisplayedCell = OutputDataRow.Cells(0)
+                                        .FirstDisplayedCell = OutputDataRow.Cells(COLUMN_CHECK)
                                         .ClearSelection()
-                                        OutputDataRow.Cells(3).Selected = True
-                                        .CurrentCell = OutputDataRow.Cells(3)
+                                        OutputDataRow.Cells(COLUMN_LEN).Selected = True
+                                        .CurrentCell = OutputDataRow.Cells(COLUMN_LEN)
                                     End With
                                     Exit Function
                                 End If
@@ -572,17 +572,17 @@ Partial Public Class frmList
             If CountItemCount > 0 Then
                 '項目をグループ化して取得する場合は、TRUEのときに各項目の設定がされているかチェック
                 For Each OutputDataRow As DataGridViewRow In grdColumn.Rows
-                    If OutputDataRow.Cells(0).Value = True AndAlso _
-                        CType(OutputDataRow.Cells(2).Value, String) = "" Then
+                    If OutputDataRow.Cells(COLUMN_CHECK).Value = True AndAlso _
+                        CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = "" Then
                         '出力方式の指定がないとき
                         MsgBox(My.Resources.Message.GROUPBY_NOT_SET, _
                                MsgBoxStyle.Information, My.Resources.FormParts.FORM_LIST_CAPTION)
                         With grdColumn
                             .Focus()
-                            .FirstDisplayedCell = OutputDataRow.Cells(0)
+                            .FirstDisplayedCell = OutputDataRow.Cells(COLUMN_CHECK)
                             .ClearSelection()
-                            OutputDataRow.Cells(2).Selected = True
-                            .CurrentCell = OutputDataRow.Cells(2)
+                            OutputDataRow.Cells(COLUMN_GROUP).Selected = True
+                            .CurrentCell = OutputDataRow.Cells(COLUMN_GROUP)
                         End With
                         Exit Function
                     End If
