@@ -6,36 +6,13 @@ Imports System.Data.SqlClient
 Imports System.Text.Encoding
 Imports TablesSearch.My.Resources
 
-' *****************************************************************************
-'　
-'
-'   　　differences with frmList.vb(from V1.1.0.0 to V1.2.0.0):
-'●メソッド宣言の補足がない場合はコードに変更無
-'● は、在る場合はメソッド名を表す
-'○ は、同上で名前変更を表す
-'▲ は、同上でコード修正を表す
-'【補足】が無い場合は、コードの変更なし
-'  「*****」はメソッドの区切り、
-'   回数は変更比率を表す
-'
-'△▲の追加、変更※※※　項目名[開始位置-終了位置]///旧コード⇒新コード（行）　　　【補足】
-'    ●New【追加】
-'    ●Dispose
-'    ●InitializeComponent【追加】
-'****************************************************************************
 Partial Public Class frmList
     Inherits System.Windows.Forms.Form
-    '============================================================================================================
-    '　項目名：
-    '　　機能：
-    '　　　＊全ソース（V1.2.0.0）
-    '============================================================================================================
 
-#Region "● rdoCondition_CheckedChanged"
+#Region "rdoCondition_CheckedChanged"
     '============================================================================================================
     '　項目名：検索（[rdoConditionOR]と[rdoConditionAND]の共通処理）
     '　　機能：発生イベントに関わらず処理を共通化
-    '　　　＊ソース（V1.2.0.0）
     '============================================================================================================
     Private Sub rdoCondition_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
                                             Handles rdoConditionOR.CheckedChanged, _
@@ -46,11 +23,10 @@ Partial Public Class frmList
     End Sub
 #End Region
 
-#Region "● rdoItem_CheckedChanged"
+#Region "rdoItem_CheckedChanged"
     '============================================================================================================
     '　項目名：検索（[rdoItemSubname]と[rdoItemSubnamePlus]と[rdoItemName]の共通処理）
     '　　機能：発生イベントに関わらず処理を共通化
-    '　　　＊ソース（V1.2.0.0）
     '============================================================================================================
     Private Sub rdoItem_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
                                             Handles rdoItemSubname.CheckedChanged, rdoItemName.CheckedChanged, rdoItemSubnamePlus.CheckedChanged
@@ -58,11 +34,10 @@ Partial Public Class frmList
     End Sub
 #End Region
 
-#Region "● cmbSort_SelectedIndexChanged"
+#Region "cmbSort_SelectedIndexChanged"
     '============================================================================================================
     '　項目名：一覧（[cmbSortColumn1]と[cmbSortDirection1]と[cmbSortColumn2]と[cmbSortDirection2]と[cmbSortColumn3]と[cmbSortDirection3]）
     '　　機能：発生イベントに関わらず処理を共通化
-    '　　　＊ソース（V1.2.0.0）
     '============================================================================================================
     Private Sub cmbSort_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
                                 Handles cmbSortDirection2.SelectedIndexChanged,
@@ -77,11 +52,10 @@ Partial Public Class frmList
     End Sub
 #End Region
 
-#Region "● mnuNarrow_Opening"
+#Region "mnuNarrow_Opening"
     '============================================================================================================
     '　項目名：フィルタコピー＆貼付
     '　　機能：メニューの表示チェック
-    '　　　＊ソース（V1.2.0.0）
     '============================================================================================================
     Private Sub mnuNarrow_Opening(sender As Object, e As CancelEventArgs) Handles mnuNarrow.Opening
         Try
@@ -111,12 +85,11 @@ Partial Public Class frmList
         End Try
     End Sub
 #End Region
-#Region "▲ mnuitemOutputCopy_Click"
+#Region "mnuitemOutputCopy_Click"
     '============================================================================================================
     '　項目名：メインテーブルコピー
     '　　機能：変更なし
     '　　変更：["MsgBox(" + Message.EXCEPTION_OCCURED → "MsgBox(Message.EXCEPTION_OCCURED]
-    '　　　＊ソース（V1.2.0.0）
     '============================================================================================================
     Private Sub mnuitemOutputCopy_Click(sender As Object, e As EventArgs) Handles mnuitemOutputCopy.Click
         Try
@@ -137,12 +110,11 @@ Partial Public Class frmList
         End Try
     End Sub
 #End Region
-#Region "▲ mnuitemOutputAllSelect_Click"
+#Region "mnuitemOutputAllSelect_Click"
     '============================================================================================================
     '　項目名：メインテーブル全選択
     '　　機能：変更なし
     '　　変更：["MsgBox(" + Message.EXCEPTION_OCCURED → "MsgBox(Message.EXCEPTION_OCCURED]
-    '　　　＊ソース（V1.2.0.0）
     '============================================================================================================
     Private Sub mnuitemOutputAllSelect_Click(sender As Object, e As EventArgs) Handles mnuitemOutputAllSelect.Click
         Try
@@ -157,11 +129,10 @@ Partial Public Class frmList
         End Try
     End Sub
 #End Region
-#Region "● mnuNarrow_Closed"
+#Region "mnuNarrow_Closed"
     '============================================================================================================
     '　項目名：フィルタコピー＆貼付
     '　　機能：メニュー使用を可能に
-    '　　　＊ソース（V1.2.0.0）
     '============================================================================================================
     Private Sub mnuNarrow_Closed(sender As Object, e As ToolStripDropDownClosedEventArgs) Handles mnuNarrow.Closed
         Try
@@ -180,11 +151,10 @@ Partial Public Class frmList
     End Sub
 #End Region
 
-#Region "● mnuitemNarrowCut_Click"
+#Region "mnuitemNarrowCut_Click"
     '============================================================================================================
     '　項目名：フィルタ切取
     '　　機能：選択セルの内容を切取
-    '　　　＊ソース（V1.2.0.0）
     '============================================================================================================
     Private Sub mnuitemNarrowCut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuitemNarrowCut.Click
         Dim obj As DataObject
@@ -217,12 +187,11 @@ Partial Public Class frmList
         End Try
     End Sub
 #End Region
-#Region "▲ mnuitemNarrowCopy_Click"
+#Region "mnuitemNarrowCopy_Click"
     '============================================================================================================
     '　項目名：フィルタコピー
     '　　機能：フィルタ内容をコピー
     '　　変更：["MsgBox(" + Message.EXCEPTION_OCCURED → "MsgBox(Message.EXCEPTION_OCCURED]
-    '　　　＊ソース（V1.2.0.0）
     '============================================================================================================
     Private Sub mnuitemNarrowCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuitemNarrowCopy.Click
         Try
@@ -242,11 +211,10 @@ Partial Public Class frmList
         End Try
     End Sub
 #End Region
-#Region "● mnuitemNarrowPaste_Click"
+#Region "mnuitemNarrowPaste_Click"
     '============================================================================================================
     '　項目名：フィルタ貼付
     '　　機能：開始セルから貼付
-    '　　　＊ソース（V1.2.0.0）
     '============================================================================================================
     Private Sub mnuitemNarrowPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuitemNarrowPaste.Click
         Try
@@ -352,11 +320,10 @@ Partial Public Class frmList
     End Sub
 #End Region
 
-#Region "● mnuitemNarrowDelete_Click"
+#Region "mnuitemNarrowDelete_Click"
     '============================================================================================================
     '　項目名：フィルタ削除
     '　　機能：なし⇒実際はキー送信
-    '　　　＊ソース（V1.2.0.0）
     '============================================================================================================
     Private Sub mnuitemNarrowDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuitemNarrowDelete.Click
         ' The Delete key is sent instead of clearing cells here, so grdNarrowData_KeyDown does the
@@ -365,12 +332,11 @@ Partial Public Class frmList
         My.Computer.Keyboard.SendKeys("{DEL}", False)
     End Sub
 #End Region
-#Region "▲ mnuitemNarrowAllSelect_Click"
+#Region "mnuitemNarrowAllSelect_Click"
     '============================================================================================================
     '　項目名：フィルタ全選択
     '　　機能：フィルタ内容を全選択
     '　　変更：["MsgBox(" + Message.EXCEPTION_OCCURED → "MsgBox(Message.EXCEPTION_OCCURRED]
-    '　　　＊ソース（V1.2.0.0）
     '============================================================================================================
     Private Sub mnuitemNarrowAllSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuitemNarrowAllSelect.Click
         Try
@@ -385,11 +351,10 @@ Partial Public Class frmList
         End Try
     End Sub
 #End Region
-#Region "● lstNarrowColumn_SelectedValueChanged"
+#Region "lstNarrowColumn_SelectedValueChanged"
     '============================================================================================================
     '　項目名：フィルタ(キー)
     '　　機能：キー項目確定時、フィルタフィールド(列）を生成
-    '　　　＊ソース（V1.2.0.0）
     '============================================================================================================
     Private Sub lstNarrowColumn_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) _
                                             Handles lstNarrowColumn.SelectedValueChanged
@@ -438,11 +403,10 @@ Partial Public Class frmList
                    FormParts.FORM_LIST_CAPTION)
         End Try
     End Sub
-#Region "● grdNarrowData_CellValueChanged"
+#Region "grdNarrowData_CellValueChanged"
     '============================================================================================================
     '　項目名：フィルター(キーフィルターセル)
     '　　機能：変更があった時、ボタンの使用制限を設定
-    '　　　＊ソース（V1.2.0.0）
     '============================================================================================================
     Private Sub grdNarrowData_CellValueChanged(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles _
                                                     grdNarrowData.CellValueChanged
@@ -465,11 +429,10 @@ Partial Public Class frmList
         End Try
     End Sub
 #End Region
-#Region "● grdNarrowData_KeyDown"
+#Region "grdNarrowData_KeyDown"
     '============================================================================================================
     '　項目名：フィルター(キーフィルターセル)
     '　　機能：DEL キーの処理
-    '　　　＊ソース（V1.2.0.0）
     '============================================================================================================
     Private Sub grdNarrowData_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles _
                                             grdNarrowData.KeyDown
@@ -505,11 +468,10 @@ Partial Public Class frmList
         End Try
     End Sub
 #End Region
-#Region "● グリッドビューに行ヘッダー・ナンバーを設定"
+#Region "グリッドビューに行ヘッダー・ナンバーを設定"
     '============================================================================================================
     '　項目名：グリッドビューに行ヘッダー・ナンバーを設定
     '　　機能：
-    '　　　＊ソース（V1.2.0.0-0.0）
     '============================================================================================================
     '   メイン出力
     ''' <summary>
@@ -550,11 +512,10 @@ Partial Public Class frmList
         End Try
     End Sub
 #End Region
-#Region "● grdNarrowData_RowPostPaint"
+#Region "grdNarrowData_RowPostPaint"
     '============================================================================================================
     '　項目名：グリッドビューに行ヘッダー・ナンバーを設定
     '　　機能：
-    '　　　＊ソース（V1.2.0.0）
     '============================================================================================================
     '   キーコンディション処理
     ''' <summary>
