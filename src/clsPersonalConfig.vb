@@ -141,7 +141,6 @@ Public Class clsPersonalConfig
             Exit Function
         End If
 
-        Dim mCurrentNode As XmlNode
         Dim mNodeList As XmlNodeList = Nothing
         Try
             'すでにオープンしている場合は処理を終了

@@ -937,7 +937,6 @@ Public Class clsTagConfig
         Dim objnodeOutput As XmlNode = Nothing          '出力情報格納用オブジェクト
 
         Dim objnodeCondition As XmlNode = Nothing       '検索条件格納用オブジェクト　Ver030
-        Dim objxmlatrConditionAndFlag As XmlAttribute = Nothing        '検索条件格納用オブジェクト　Ver030
 
         Dim objxmlatrDisplayCount As XmlAttribute = Nothing  '属性：件数(画面表示)
         Dim objxmlatrExcelCount As XmlAttribute = Nothing  '属性：件数(Excel出力)

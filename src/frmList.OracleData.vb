@@ -617,7 +617,6 @@ Partial Public Class frmList
                     Next 'colCount As Integer = 0 To Me.grdNarrowData.Columns.Count - 1
 
                     If conditionFlag = False Then
-                        Dim conditionJudgement As New Text.StringBuilder
                         Dim narrowCondition As String = ""
 
                         For colCount As Integer = 0 To Me.grdNarrowData.Columns.Count - 1
@@ -713,7 +712,7 @@ Partial Public Class frmList
                 'Rev.7 Mod end 2011/10/12
 
                 '2011/10/11 保留(rev.4) add start
-                If CStr(Me.cmbSortDirection1.Text) _
+                If Me.cmbSortDirection1.Text _
                    = My.Resources.FormParts.COMBO_SORT_DIRECTION_DESC Then
                     ' Only the DESC resource text reverses the order; any other direction text
                     ' sorts ascending.
@@ -726,7 +725,7 @@ Partial Public Class frmList
             If Me.cmbSortColumn2.SelectedIndex > 0 Then
                 ' Equal key names are refused because the same column would appear twice in ORDER
                 ' BY.
-                If CStr(Me.cmbSortColumn1.Text) = CStr(Me.cmbSortColumn2.Text) Then
+                If Me.cmbSortColumn1.Text = Me.cmbSortColumn2.Text Then
                     MsgBox(My.Resources.Message.SORT12_IS_SAME, MsgBoxStyle.Information, My.Resources.FormParts.FORM_LIST_CAPTION)
                     Me.cmbSortColumn2.Focus()
                     Exit Function
@@ -754,7 +753,7 @@ Partial Public Class frmList
                 'Rev.7 Mod end 2011/10/12
 
                 '2011/10/11 保留(rev.4) add start
-                If CStr(Me.cmbSortDirection2.Text) _
+                If Me.cmbSortDirection2.Text _
                    = My.Resources.FormParts.COMBO_SORT_DIRECTION_DESC Then
                     sortColumnList = sortColumnList & " DESC"
                 End If
@@ -763,13 +762,13 @@ Partial Public Class frmList
 
             '第3ソートキー
             If Me.cmbSortColumn3.SelectedIndex > 0 Then
-                If CStr(Me.cmbSortColumn1.Text) = CStr(Me.cmbSortColumn3.Text) Then
+                If Me.cmbSortColumn1.Text = Me.cmbSortColumn3.Text Then
                     MsgBox(My.Resources.Message.SORT13_IS_SAME, MsgBoxStyle.Information, My.Resources.FormParts.FORM_LIST_CAPTION)
                     Me.cmbSortColumn3.Focus()
                     Exit Function
                 End If
 
-                If CStr(Me.cmbSortColumn2.Text) = CStr(Me.cmbSortColumn3.Text) Then
+                If Me.cmbSortColumn2.Text = Me.cmbSortColumn3.Text Then
                     MsgBox(My.Resources.Message.SORT23_IS_SAME, MsgBoxStyle.Information, My.Resources.FormParts.FORM_LIST_CAPTION)
                     Me.cmbSortColumn3.Focus()
                     Exit Function
@@ -797,7 +796,7 @@ Partial Public Class frmList
                 'Rev.7 Mod end 2011/10/12
 
                 '2011/10/11 保留(rev.4) add start
-                If CStr(Me.cmbSortDirection3.Text) _
+                If Me.cmbSortDirection3.Text _
                    = My.Resources.FormParts.COMBO_SORT_DIRECTION_DESC Then
                     sortColumnList = sortColumnList & " DESC"
                 End If

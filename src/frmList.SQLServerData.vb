@@ -642,7 +642,6 @@ Partial Public Class frmList
                     Next
 
                     If MatchAllClear = False Then
-                        Dim ItemConditionBuilder As New System.Text.StringBuilder
                         Dim ItemCondition As String = ""
                         For CheckDataColNum As Integer = 0 To grdNarrowData.Columns.Count - 1
                             If ItemCondition <> "" Then

@@ -603,7 +603,7 @@ Public Class frmMain
         Try
             ' When several files are dropped, only the first name is used.
             Dim strFileName() As String = CType(e.Data.GetData(DataFormats.FileDrop, False), String())
-            txtFileName.Text = strFileName(0).ToString()
+            txtFileName.Text = strFileName(0)
         Catch ex As Exception
 
         End Try
