@@ -85,7 +85,7 @@ Public Class clsDbInterfaceTool
 
     '---------------------------------------------------------
     Public Function executeNonQuery(ByVal aSqlList() As String) As Integer
-        Dim sb As SqlClient.SqlConnection
+        Dim myConnection As SqlClient.SqlConnection
         Dim command As SqlCommand
         Dim i As Long = 0
         Dim rest As Long = 0
@@ -115,14 +115,14 @@ Public Class clsDbInterfaceTool
         End Try
 
         Try
-            sb = New SqlClient.SqlConnection
-            Using (sb)
-                sb.ConnectionString = m_ConnectionString
-                sb.Open()
+            myConnection = New SqlClient.SqlConnection
+            Using (myConnection)
+                myConnection.ConnectionString = m_ConnectionString
+                myConnection.Open()
 
                 Dim trans As SqlTransaction = Nothing
                 Try
-                    trans = sb.BeginTransaction
+                    trans = myConnection.BeginTransaction
 
                     ' Blank entries are skipped by the same rule as the pre-check, so the loop
                     ' always runs at least one command.
@@ -130,7 +130,7 @@ Public Class clsDbInterfaceTool
                         activeSql = aSqlList(CInt(i))
                         If aSqlList(CInt(i)) <> Nothing Then
                             If 0 < aSqlList(CInt(i)).Trim().Length Then
-                                command = New SqlCommand(aSqlList(CInt(i)), sb)
+                                command = New SqlCommand(aSqlList(CInt(i)), myConnection)
                                 Using (command)
                                     command.CommandType = CommandType.Text
                                     command.CommandTimeout = m_Timeout
@@ -199,18 +199,18 @@ Public Class clsDbInterfaceTool
 
         Try
 
-            Using sb As New SqlClient.SqlConnection
-                sb.ConnectionString = m_ConnectionString
-                sb.Open()
+            Using myConnection As New SqlClient.SqlConnection
+                myConnection.ConnectionString = m_ConnectionString
+                myConnection.Open()
 
                 Dim trans As SqlTransaction = Nothing
                 Try
-                    trans = sb.BeginTransaction
+                    trans = myConnection.BeginTransaction
 
                     activeSql = aSql
                     If aSql <> Nothing Then
                         If 0 < aSql.Trim().Length Then
-                            Using command As New SqlCommand(aSql, sb)
+                            Using command As New SqlCommand(aSql, myConnection)
                                 command.CommandType = CommandType.Text
                                 command.CommandTimeout = m_Timeout
                                 command.Transaction = trans
@@ -251,14 +251,14 @@ Public Class clsDbInterfaceTool
 
         Try
 
-            Using sb As New SqlClient.SqlConnection
-                sb.ConnectionString = m_ConnectionString
-                sb.Open()
+            Using myConnection As New SqlClient.SqlConnection
+                myConnection.ConnectionString = m_ConnectionString
+                myConnection.Open()
 
                 ' No CommandTimeout is set, so the SqlCommand default of 30 seconds applies, not
                 ' m_Timeout. The result is Nothing when there are no rows and DBNull.Value when
                 ' the value is NULL.
-                Using cmd As New SqlCommand(aSql, sb)
+                Using cmd As New SqlCommand(aSql, myConnection)
                     result = cmd.ExecuteScalar()
                 End Using
             End Using
@@ -275,7 +275,7 @@ Public Class clsDbInterfaceTool
     ByVal argFileName As String) As Integer
         ' Runs argSql as a non-query with the file bytes bound to @filedata and returns the rows
         ' affected. argSql must reference @filedata.
-        Dim numRowsEffected As Integer = 0
+        Dim numRowsAffected As Integer = 0
         Try
 
             ' Read a file on the hard disk and save
@@ -303,7 +303,7 @@ Public Class clsDbInterfaceTool
                     ' never open a connection.
                     myConnection.Open()
 
-                    numRowsEffected = myCommand.ExecuteNonQuery()
+                    numRowsAffected = myCommand.ExecuteNonQuery()
 
                     myConnection.Close()
 
@@ -314,7 +314,7 @@ Public Class clsDbInterfaceTool
             Throw (ex)
         End Try
 
-        Return numRowsEffected
+        Return numRowsAffected
 
     End Function
 
@@ -325,11 +325,11 @@ Public Class clsDbInterfaceTool
 
         Try
 
-            Using sb As New SqlClient.SqlConnection
-                sb.ConnectionString = m_ConnectionString
-                sb.Open()
+            Using myConnection As New SqlClient.SqlConnection
+                myConnection.ConnectionString = m_ConnectionString
+                myConnection.Open()
 
-                Using command As SqlCommand = New SqlCommand(aSql, sb)
+                Using command As SqlCommand = New SqlCommand(aSql, myConnection)
                     command.CommandType = System.Data.CommandType.Text
                     command.CommandTimeout = m_Timeout
 
@@ -381,15 +381,15 @@ Public Class clsDbInterfaceTool
                         ' FileMode.Create replaces any existing file. Using closes it when a
                         ' row throws, too.
                         Using myFileStram As New FileStream(argOutputFileName, FileMode.Create, FileAccess.Write)
-                            Dim myBinartWriter As New BinaryWriter(myFileStram)
+                            Dim myBinaryWriter As New BinaryWriter(myFileStram)
 
                             Do While myDataReader.Read
                                 ' A NULL value arrives as DBNull, and this cast throws on it.
                                 myFileData = CType(myDataReader.GetValue(0), Byte())
-                                myBinartWriter.Write(myFileData, 0, myFileData.Length)
-                                myBinartWriter.Flush()
+                                myBinaryWriter.Write(myFileData, 0, myFileData.Length)
+                                myBinaryWriter.Flush()
                             Loop
-                            myBinartWriter.Close()
+                            myBinaryWriter.Close()
                             myFileStram.Close()
                             myByteResult = True
                         End Using
@@ -416,11 +416,11 @@ Public Class clsDbInterfaceTool
 
         Try
 
-            Using sb As New SqlClient.SqlConnection
-                sb.ConnectionString = m_ConnectionString
-                sb.Open()
+            Using myConnection As New SqlClient.SqlConnection
+                myConnection.ConnectionString = m_ConnectionString
+                myConnection.Open()
 
-                Using command As SqlCommand = New SqlCommand(aProcedureName, sb)
+                Using command As SqlCommand = New SqlCommand(aProcedureName, myConnection)
                     command.CommandTimeout = m_Timeout
                     command.CommandType = CommandType.StoredProcedure
 

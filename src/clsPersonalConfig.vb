@@ -58,7 +58,7 @@ Public Class clsPersonalConfig
     ''' Holds the directory first and then the full file path. An empty value means no usable
     ''' location was found.
     ''' </summary>
-    Private glbConfigulationFileName As String = ""
+    Private glbConfigurationFileName As String = ""
     ''' <summary>
     ''' Nothing means the file is not open. Every accessor checks this and returns its default.
     ''' </summary>
@@ -92,32 +92,32 @@ Public Class clsPersonalConfig
     ''' </history>
     Public Sub New(ByVal argApplicationName As String)
         Try
-            glbConfigulationFileName = ""
+            glbConfigurationFileName = ""
 
             '既存ディレクトリのパスを返すコードに修正
             Try
                 ' CurrentDeployment throws when the program is not running as a ClickOnce
                 ' deployment. The empty value set in the Catch sends the code to the
                 ' StartupPath fallback below.
-                glbConfigulationFileName = System.Deployment.Application.ApplicationDeployment.CurrentDeployment.DataDirectory
+                glbConfigurationFileName = System.Deployment.Application.ApplicationDeployment.CurrentDeployment.DataDirectory
             Catch ex As Exception
-                glbConfigulationFileName = ""
+                glbConfigurationFileName = ""
             End Try
 
             ' A data directory that is empty or does not exist also falls back to StartupPath.
-            If glbConfigulationFileName = "" OrElse Directory.Exists(glbConfigulationFileName.Trim()) = False Then
-                glbConfigulationFileName = System.Windows.Forms.Application.StartupPath
+            If glbConfigurationFileName = "" OrElse Directory.Exists(glbConfigurationFileName.Trim()) = False Then
+                glbConfigurationFileName = System.Windows.Forms.Application.StartupPath
             End If
 
-            If glbConfigulationFileName = "" OrElse Directory.Exists(glbConfigulationFileName.Trim()) = False Then
+            If glbConfigurationFileName = "" OrElse Directory.Exists(glbConfigurationFileName.Trim()) = False Then
                 Throw New Exception("コンフィグファイル格納ディレクトリにアクセスできません。")
             Else
                 'コンフィグファイル名を生成
 
-                If glbConfigulationFileName.Substring(glbConfigulationFileName.Length - 1, 1) <> "\" Then
-                    glbConfigulationFileName = glbConfigulationFileName & "\"
+                If glbConfigurationFileName.Substring(glbConfigurationFileName.Length - 1, 1) <> "\" Then
+                    glbConfigurationFileName = glbConfigurationFileName & "\"
                 End If
-                glbConfigulationFileName = glbConfigulationFileName & XML_FILE_NAME
+                glbConfigurationFileName = glbConfigurationFileName & XML_FILE_NAME
 
                 'アプリケーション名を格納
                 glbApplicationName = argApplicationName
@@ -125,7 +125,7 @@ Public Class clsPersonalConfig
         Catch ex As Exception
             ' The exception thrown above lands here too, so construction never fails. An empty
             ' file name then turns open and close into no-ops, and open returns False.
-            glbConfigulationFileName = ""
+            glbConfigurationFileName = ""
         End Try
     End Sub
 
@@ -137,7 +137,7 @@ Public Class clsPersonalConfig
         '返値変数を初期化
         open = False
         'コンフィグファイル名が生成されていない場合は処理を終了
-        If glbConfigulationFileName = "" Then
+        If glbConfigurationFileName = "" Then
             Exit Function
         End If
 
@@ -152,7 +152,7 @@ Public Class clsPersonalConfig
             '本体を初期化
             glbXMLDocument = New XmlDocument()
             'XMLファイルが存在しない場合は、XMLファイルを新規作成
-            If File.Exists(glbConfigulationFileName) = False Then
+            If File.Exists(glbConfigurationFileName) = False Then
                 '宣言要素作成
                 glbXMLDocument.AppendChild(glbXMLDocument.CreateXmlDeclaration(XML_VERSION, XML_ENCODING, Nothing))
                 'ノード要素作成
@@ -160,10 +160,10 @@ Public Class clsPersonalConfig
 
                 ' The new file is saved first so the single Load below serves both the new and
                 ' the existing case.
-                glbXMLDocument.Save(glbConfigulationFileName)
+                glbXMLDocument.Save(glbConfigurationFileName)
             End If
             'XMLを読み込む
-            glbXMLDocument.Load(glbConfigulationFileName)
+            glbXMLDocument.Load(glbConfigurationFileName)
             open = True
         Catch ex As XmlException
             ' The unread document is dropped, so a later open reads the file again.
@@ -180,7 +180,7 @@ Public Class clsPersonalConfig
     ''' </summary>
     Public Sub close(ByVal aSaveFlag As Boolean)
         'コンフィグファイル名が生成されていない場合は処理を終了
-        If glbConfigulationFileName = "" Then
+        If glbConfigurationFileName = "" Then
             Exit Sub
         End If
         '保存が指定されていれば保存
@@ -845,7 +845,7 @@ Public Class clsPersonalConfig
             ' XmlDocument.Save writes with the encoding named in the XML declaration, which is
             ' Shift_Jis for files created by open. Every exception is caught here, so close
             ' does not throw on a write error.
-            glbXMLDocument.Save(glbConfigulationFileName)
+            glbXMLDocument.Save(glbConfigurationFileName)
             save = True
 
         Catch ex As XmlException

@@ -333,7 +333,7 @@ Public Class clsTagConfig
         argItemInfoDictionary = Nothing
 
         Dim objnodeOutput As XmlNode = Nothing  '出力情報を格納するためのノードオブジェクト
-        Dim objnodeSearchCondiction As XmlNode = Nothing 'Ver030検索情報を格納するためのノードオブジェクト
+        Dim objnodeSearchCondition As XmlNode = Nothing 'Ver030検索情報を格納するためのノードオブジェクト
         Dim objnodeNarrow As XmlNode = Nothing  '絞込情報を格納するためのノードオブジェクト
         Dim objnodeSort As XmlNode = Nothing
         Dim objnodeItem As XmlNode = Nothing
@@ -431,7 +431,7 @@ Public Class clsTagConfig
                             End If
 
                             '検索条件収集開始 3.0
-                            objnodeSearchCondiction = objnodeInfo
+                            objnodeSearchCondition = objnodeInfo
 
                         End If
 
@@ -528,9 +528,9 @@ Public Class clsTagConfig
 
 
                 '検索条件情報を格納 'Ver030
-                If objnodeSearchCondiction IsNot Nothing Then
+                If objnodeSearchCondition IsNot Nothing Then
                     argConditionInfoList = New List(Of ConditionInfoStruct)
-                    For Each objnodeCondition In objnodeSearchCondiction.ChildNodes
+                    For Each objnodeCondition In objnodeSearchCondition.ChildNodes
                         If objnodeCondition.NodeType.Equals(XmlNodeType.Element) AndAlso _
                             (objnodeCondition.Name = "SQL") AndAlso _
                             (objnodeCondition.InnerText <> "") Then

@@ -270,7 +270,7 @@ Partial Public Class frmCondition
 
         Try
 
-            Dim sOprator As String
+            Dim sOperator As String
             Dim sValue As String
             Dim sAtt As String
 
@@ -278,7 +278,7 @@ Partial Public Class frmCondition
             ' followed by the mark, which is lo.Length + 3 characters.
             sAtt = ConditionLabel.Substring(0, ConditionLabel.IndexOf("[")).Replace("[", "")
             sValue = ConditionLabel.Substring(ConditionLabel.IndexOf("]")).Replace("]", "")
-            sOprator = sValue.Substring(0, 1)
+            sOperator = sValue.Substring(0, 1)
             ' A value of three characters or fewer is just the operator and an empty pair of
             ' quotes. It is treated as empty, so an empty quoted value selects no option.
             If sValue.Length <= 3 Then
@@ -298,13 +298,13 @@ Partial Public Class frmCondition
                 End If
                 ' This strips the surrounding quotes from "'hi'".
                 txtRangeUpper.Text = sValue.Substring(1, sValue.Length - 2)
-            ElseIf sOprator = My.Resources.FormParts.MARK_GE AndAlso sValue <> "" Then '以上
+            ElseIf sOperator = My.Resources.FormParts.MARK_GE AndAlso sValue <> "" Then '以上
                 rdoTextLower.Checked = True
                 txtLower.Text = sValue.Substring(1, sValue.Length - 2)
-            ElseIf sOprator = My.Resources.FormParts.MARK_LE AndAlso sValue <> "" Then '以下
+            ElseIf sOperator = My.Resources.FormParts.MARK_LE AndAlso sValue <> "" Then '以下
                 rdoTextUpper.Checked = True
                 txtUpper.Text = sValue.Substring(1, sValue.Length - 2)
-            ElseIf sOprator = My.Resources.FormParts.MARK_EQ AndAlso sValue <> "" Then '完全一致
+            ElseIf sOperator = My.Resources.FormParts.MARK_EQ AndAlso sValue <> "" Then '完全一致
                 rdoTextAgreement.Checked = True
                 txtAgreement.Text = ""
 
@@ -386,7 +386,7 @@ Partial Public Class frmCondition
 
                 Loop
 
-            ElseIf sOprator = My.Resources.FormParts.MARK_NE AndAlso sValue <> "" Then '不一致
+            ElseIf sOperator = My.Resources.FormParts.MARK_NE AndAlso sValue <> "" Then '不一致
                 rdoTextDisagreement.Checked = True
                 txtDisagreement.Text = ""
 

@@ -163,10 +163,10 @@ Partial Public Class frmList
             Me.Cursor = Cursors.WaitCursor
             Me.Enabled = False
 
-            Dim numOutputCount As Integer = 0
+            Dim intOutputCount As Integer = 0
             ' 0 means all rows are requested.
             If rdoExcelCountTop.Checked = True Then
-                numOutputCount = Convert.ToInt32(numExcelCount.Value)
+                intOutputCount = Convert.ToInt32(numExcelCount.Value)
             End If
 
             '出力対象項目
@@ -200,9 +200,9 @@ Partial Public Class frmList
             Dim tempDataTable As DataTable = Nothing
 
             If Me.DatabaseKind = "Oracle" Then
-                tempDataTable = Me.getDataTableForOracle(numOutputCount, listColumnName)
+                tempDataTable = Me.getDataTableForOracle(intOutputCount, listColumnName)
             Else
-                tempDataTable = Me.getDataTableForSQLServer(numOutputCount, listColumnName)
+                tempDataTable = Me.getDataTableForSQLServer(intOutputCount, listColumnName)
             End If
 
             ' When no table is returned, the handler exits without an operation log entry; the
@@ -211,10 +211,10 @@ Partial Public Class frmList
                 Exit Sub
             End If
 
-            ' Truncation applies only when all rows were requested (numOutputCount = 0). An
+            ' Truncation applies only when all rows were requested (intOutputCount = 0). An
             ' ExcelMaxRowCount of 0 or less means no limit. For example, with a limit of 1000 and
             ' 1200 rows, the message names row 1001 and the last 200 rows are removed.
-            If numOutputCount = 0 AndAlso mdlAppConfig.ExcelMaxRowCount > 0 AndAlso _
+            If intOutputCount = 0 AndAlso mdlAppConfig.ExcelMaxRowCount > 0 AndAlso _
                mdlAppConfig.ExcelMaxRowCount < tempDataTable.Rows.Count Then
 
                 MsgBox("Excelの出力制限を超えているため、" & mdlAppConfig.ExcelMaxRowCount + 1 & "件目以降のデータを切り捨てます。", MsgBoxStyle.Exclamation, Me.Text)
@@ -567,10 +567,7 @@ Partial Public Class frmList
 
 #End Region
 
-    ''' <summary>
-    ''' Despite its name, this handler is attached only to numDisplayCount.
-    ''' </summary>
-    Private Sub numOutputCount_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles numDisplayCount.ValueChanged
+    Private Sub numDisplayCount_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles numDisplayCount.ValueChanged
 
         enabledButton(False)
 

@@ -105,16 +105,16 @@ Partial Public Class frmList
             For i As Integer = 0 To Me.grdOutputData.Columns.Count - 1
                 For j As Integer = 0 To Me.grdOutputData.Columns.Count - 1
                     If Me.grdOutputData.Columns.Item(j).DisplayIndex = i Then
-                        Dim srtOrgHead As String
+                        Dim strOrgHead As String
                         Dim strTarget As String
 
-                        srtOrgHead = Me.grdOutputData.Columns.Item(j).HeaderText
-                        lstOutputColumn.Add(srtOrgHead)
+                        strOrgHead = Me.grdOutputData.Columns.Item(j).HeaderText
+                        lstOutputColumn.Add(strOrgHead)
 
-                        strTarget = srtOrgHead
+                        strTarget = strOrgHead
                         If Me.glbOutputColumnHeaderDictionary IsNot Nothing Then
-                            If Me.glbOutputColumnHeaderDictionary.ContainsKey(srtOrgHead) Then
-                                strTarget = Me.glbOutputColumnHeaderDictionary.Item(srtOrgHead)
+                            If Me.glbOutputColumnHeaderDictionary.ContainsKey(strOrgHead) Then
+                                strTarget = Me.glbOutputColumnHeaderDictionary.Item(strOrgHead)
                             End If
                         End If
                         lstOutputColumnHead.Add(strTarget)

@@ -66,11 +66,11 @@ Partial Public Class frmList
             Else
                 mnuitemNarrowCut.Enabled = True
             End If
-            Dim clipBoad As String
+            Dim clipText As String
             ' GetData returns Nothing when the clipboard holds no text, and Paste is then disabled
             ' for this opening of the menu.
-            clipBoad = Clipboard.GetData(DataFormats.UnicodeText)
-            If clipBoad Is Nothing Then
+            clipText = Clipboard.GetData(DataFormats.UnicodeText)
+            If clipText Is Nothing Then
                 mnuitemNarrowPaste.Enabled = False
             Else
                 mnuitemNarrowPaste.Enabled = True
@@ -218,9 +218,9 @@ Partial Public Class frmList
     '============================================================================================================
     Private Sub mnuitemNarrowPaste_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuitemNarrowPaste.Click
         Try
-            Dim clipBoad As String
-            clipBoad = Clipboard.GetData(DataFormats.UnicodeText)
-            If clipBoad Is Nothing Then
+            Dim clipText As String
+            clipText = Clipboard.GetData(DataFormats.UnicodeText)
+            If clipText Is Nothing Then
                 ' This exit comes before the wait cursor is set. The Finally block still runs and
                 ' resets the cursor and VirtualMode.
                 Exit Sub
@@ -230,10 +230,10 @@ Partial Public Class frmList
             ' reports it.
             Dim startPasteColumnIndex As Integer = Me.grdNarrowData.CurrentCell.ColumnIndex
             Dim startPasteRowIndex As Integer = Me.grdNarrowData.CurrentCell.RowIndex
-            If clipBoad <> "" Then
+            If clipText <> "" Then
                 '貼付データを配列へ
                 ' A line ends with CR LF, or with LF alone in Mono's clipboard text.
-                Dim allLine As String() = clipBoad.Replace(vbCrLf, vbLf).Split(ControlChars.Lf)
+                Dim allLine As String() = clipText.Replace(vbCrLf, vbLf).Split(ControlChars.Lf)
                 ' A spreadsheet ends its text with a line break, which starts no line of its own.
                 If allLine.Length > 1 AndAlso allLine(allLine.Length - 1) = "" Then ReDim Preserve allLine(allLine.Length - 2)
 

@@ -12,7 +12,7 @@ Partial Public Class frmList
     ''' <returns>取得データテーブル</returns>
     Private Function getDataTableForSQLServer(ByVal argGetCount As Integer, _
                                               ByVal argOutputColumnNameList As List(Of String)) As DataTable
-        Dim OutputCriteria As New Dictionary(Of String, String)
+        Dim GroupByColumnDic As New Dictionary(Of String, String)
         Dim ReturnData As DataTable = Nothing
         Dim SelectStr As String = ""
         Dim ConditionStr As String = ""
@@ -40,7 +40,7 @@ Partial Public Class frmList
             Next
 
             '出力項目文字列項目作成処理
-            Dim CountItemCount As Integer = 0
+            Dim GroupByItemCount As Integer = 0
             For Each GetOutputColumnName As String In argOutputColumnNameList
                 If SelectStr <> "" Then
                     SelectStr += ", "
@@ -54,23 +54,23 @@ Partial Public Class frmList
                                 clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_ALL Then
                                 '全行
                                 SelectStr += "Convert(varchar, [" + GetOutputColumnName + "]) AS [" + GetOutputColumnName + "]"
-                                OutputCriteria.Add(GetOutputColumnName, "Convert(varchar, [" + GetOutputColumnName + "])")
-                                CountItemCount += 1
+                                GroupByColumnDic.Add(GetOutputColumnName, "Convert(varchar, [" + GetOutputColumnName + "])")
+                                GroupByItemCount += 1
                             ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_MAX Then
                                 '最大値
                                 SelectStr += "Convert(varchar, Max([" + GetOutputColumnName + "])) AS [" + GetOutputColumnName + "]"
-                                CountItemCount += 1
+                                GroupByItemCount += 1
                             ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_MIN Then
                                 '最小値
                                 SelectStr += "Convert(varchar, Min([" + GetOutputColumnName + "])) AS [" + GetOutputColumnName + "]"
-                                CountItemCount += 1
+                                GroupByItemCount += 1
                             ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_DATA_COUNT Then
                                  'カウント
                                 SelectStr += "Count([" + GetOutputColumnName + "]) AS [" + GetOutputColumnName + "]"
-                                CountItemCount += 1
+                                GroupByItemCount += 1
                             Else
                                 SelectStr += "Convert(varchar, [" + GetOutputColumnName + "]) AS [" + GetOutputColumnName + "]"
                             End If
@@ -83,22 +83,22 @@ Partial Public Class frmList
                                    Me.ColumnDictionary(GetOutputColumnName) = "datetime" Then
                                     '日付時刻型の場合
                                     SelectStr += "Replace(Convert(varchar, [" + GetOutputColumnName + "], 121), '-', '/') AS [" + GetOutputColumnName + "]"
-                                    OutputCriteria.Add(GetOutputColumnName, "Replace(Convert(varchar, [" + GetOutputColumnName + "], 121), '-', '/')")
+                                    GroupByColumnDic.Add(GetOutputColumnName, "Replace(Convert(varchar, [" + GetOutputColumnName + "], 121), '-', '/')")
                                 ElseIf Me.ColumnDictionary.ContainsKey(GetOutputColumnName) AndAlso _
                                     clsDataTypeJudge.isSearchItemDate(Me.ColumnDictionary(GetOutputColumnName), "") Then
                                     '日付型の場合
                                     SelectStr += "Replace(Convert(varchar, [" + GetOutputColumnName + "]), '-', '/') AS [" + GetOutputColumnName + "]"
-                                    OutputCriteria.Add(GetOutputColumnName, "Replace(Convert(varchar, [" + GetOutputColumnName + "]), '-', '/')")
+                                    GroupByColumnDic.Add(GetOutputColumnName, "Replace(Convert(varchar, [" + GetOutputColumnName + "]), '-', '/')")
                                 Else
                                     SelectStr += "[" + GetOutputColumnName + "]"
-                                    OutputCriteria.Add(GetOutputColumnName, "[" + GetOutputColumnName + "]")
+                                    GroupByColumnDic.Add(GetOutputColumnName, "[" + GetOutputColumnName + "]")
                                 End If
-                                CountItemCount += 1
+                                GroupByItemCount += 1
                             ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_SUM Then
                                 '合計
                                 SelectStr += "Sum([" + GetOutputColumnName + "]) AS [" + GetOutputColumnName + "]"
-                                CountItemCount += 1
+                                GroupByItemCount += 1
                             ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_MAX Then
                                 '最大値
@@ -113,7 +113,7 @@ Partial Public Class frmList
                                 Else
                                     SelectStr += "Max([" + GetOutputColumnName + "]) AS [" + GetOutputColumnName + "]"
                                 End If
-                                CountItemCount += 1
+                                GroupByItemCount += 1
                             ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_MIN Then
                                 '最小値
@@ -128,98 +128,98 @@ Partial Public Class frmList
                                 Else
                                     SelectStr += "Min([" + GetOutputColumnName + "]) AS [" + GetOutputColumnName + "]"
                                 End If
-                                CountItemCount += 1
+                                GroupByItemCount += 1
                             ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_AVERAGE Then
                                 '平均
                                 SelectStr += "Avg([" + GetOutputColumnName + "]) AS [" + GetOutputColumnName + "]"
-                                CountItemCount += 1
+                                GroupByItemCount += 1
                             ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_DATA_COUNT Then
                                  'カウント
                                 SelectStr += "Count([" + GetOutputColumnName + "]) AS [" + GetOutputColumnName + "]"
-                                CountItemCount += 1
+                                GroupByItemCount += 1
                             ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_YYYYMMDD Then
                                 '年月日
-                                Dim SearchCriteria As String = ""
+                                Dim GroupByValue As String = ""
 
                                 If OutputDataRow.Cells(COLUMN_USER_TYPE).Value Is Nothing OrElse _
                                     CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = "" Then
-                                    SearchCriteria = "Convert(varchar, [" + GetOutputColumnName + "], 111)"
+                                    GroupByValue = "Convert(varchar, [" + GetOutputColumnName + "], 111)"
                                 ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD Then
-                                    SearchCriteria = "Left(Convert(varchar, [" + GetOutputColumnName + "]), 8)"
+                                    GroupByValue = "Left(Convert(varchar, [" + GetOutputColumnName + "]), 8)"
                                 ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD Then
-                                    SearchCriteria = "Left([" + GetOutputColumnName + "], 10)"
+                                    GroupByValue = "Left([" + GetOutputColumnName + "], 10)"
                                 ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD Then
-                                    SearchCriteria = "Left([" + GetOutputColumnName + "], 6)"
+                                    GroupByValue = "Left([" + GetOutputColumnName + "], 6)"
                                 ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
-                                    SearchCriteria = "Left([" + GetOutputColumnName + "], 8)"
+                                    GroupByValue = "Left([" + GetOutputColumnName + "], 8)"
                                 End If
 
-                                If SearchCriteria <> "" Then
-                                    SelectStr += SearchCriteria + " AS [" + GetOutputColumnName + "]"
-                                    OutputCriteria.Add(GetOutputColumnName, SearchCriteria)
-                                    CountItemCount += 1
+                                If GroupByValue <> "" Then
+                                    SelectStr += GroupByValue + " AS [" + GetOutputColumnName + "]"
+                                    GroupByColumnDic.Add(GetOutputColumnName, GroupByValue)
+                                    GroupByItemCount += 1
                                 End If
                             ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_YYYYMM Then
                                 'YYYY年MM月
-                                Dim SearchCriteria As String = ""
+                                Dim GroupByValue As String = ""
 
                                 If OutputDataRow.Cells(COLUMN_USER_TYPE).Value Is Nothing OrElse _
                                     CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = "" Then
                                     'フォーマット未指定
-                                    SearchCriteria = "Left(Convert(varchar, [" + GetOutputColumnName + "], 111), 7)"
+                                    GroupByValue = "Left(Convert(varchar, [" + GetOutputColumnName + "], 111), 7)"
                                 ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD Then
-                                    SearchCriteria = "Left(Convert(varchar, [" + GetOutputColumnName + "]), 6)"
+                                    GroupByValue = "Left(Convert(varchar, [" + GetOutputColumnName + "]), 6)"
                                 ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD Then
-                                    SearchCriteria = "Left([" + GetOutputColumnName + "], 7)"
+                                    GroupByValue = "Left([" + GetOutputColumnName + "], 7)"
                                 ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD Then
-                                    SearchCriteria = "Left([" + GetOutputColumnName + "], 4)"
+                                    GroupByValue = "Left([" + GetOutputColumnName + "], 4)"
                                 ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
-                                    SearchCriteria = "Left([" + GetOutputColumnName + "], 5)"
+                                    GroupByValue = "Left([" + GetOutputColumnName + "], 5)"
                                 End If
 
-                                If SearchCriteria <> "" Then
-                                    SelectStr += SearchCriteria + " AS [" + GetOutputColumnName + "]"
-                                    OutputCriteria.Add(GetOutputColumnName, SearchCriteria)
-                                    CountItemCount += 1
+                                If GroupByValue <> "" Then
+                                    SelectStr += GroupByValue + " AS [" + GetOutputColumnName + "]"
+                                    GroupByColumnDic.Add(GetOutputColumnName, GroupByValue)
+                                    GroupByItemCount += 1
                                 End If
                             ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_YYYY Then
                                 'YYYY年
-                                Dim SearchCriteria As String = ""
+                                Dim GroupByValue As String = ""
 
                                 If OutputDataRow.Cells(COLUMN_USER_TYPE).Value Is Nothing OrElse _
                                     CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = "" Then
                                     'フォーマット未指定
-                                    SearchCriteria = "DatePart(year, [" + GetOutputColumnName + "])"
+                                    GroupByValue = "DatePart(year, [" + GetOutputColumnName + "])"
                                 ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD Then
-                                    SearchCriteria = "Left(Convert(varchar, [" + GetOutputColumnName + "]), 4)"
+                                    GroupByValue = "Left(Convert(varchar, [" + GetOutputColumnName + "]), 4)"
                                 ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYYY_MM_DD Then
-                                    SearchCriteria = "Left([" + GetOutputColumnName + "], 4)"
+                                    GroupByValue = "Left([" + GetOutputColumnName + "], 4)"
                                 ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYMMDD OrElse _
                                     CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YY_MM_DD Then
-                                    SearchCriteria = "Left([" + GetOutputColumnName + "], 2)"
+                                    GroupByValue = "Left([" + GetOutputColumnName + "], 2)"
                                 End If
 
-                                If SearchCriteria <> "" Then
-                                    SelectStr += SearchCriteria + " AS [" + GetOutputColumnName + "]"
-                                    OutputCriteria.Add(GetOutputColumnName, SearchCriteria)
-                                    CountItemCount += 1
+                                If GroupByValue <> "" Then
+                                    SelectStr += GroupByValue + " AS [" + GetOutputColumnName + "]"
+                                    GroupByColumnDic.Add(GetOutputColumnName, GroupByValue)
+                                    GroupByItemCount += 1
                                 End If
                             ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_YEAR Then
@@ -228,16 +228,16 @@ Partial Public Class frmList
                                 If AccountsMonth = 12 Then
                                     AccountsMonth = 0
                                 End If
-                                Dim SearchCriteria As String = ""
+                                Dim GroupByValue As String = ""
 
                                 If OutputDataRow.Cells(COLUMN_USER_TYPE).Value Is Nothing OrElse _
                                     CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = "" Then
-                                    SearchCriteria = "(CASE WHEN DatePart(month, [" + GetOutputColumnName + "]) BETWEEN 1 AND " + AccountsMonth.ToString + _
+                                    GroupByValue = "(CASE WHEN DatePart(month, [" + GetOutputColumnName + "]) BETWEEN 1 AND " + AccountsMonth.ToString + _
                                         " THEN DatePart(year, [" + GetOutputColumnName + "]) - 1 WHEN DatePart(month, [" + _
                                     GetOutputColumnName + "]) BETWEEN " + (AccountsMonth + 1).ToString + " AND 12 THEN DatePart(year, [" + _
                                     GetOutputColumnName + "]) ELSE NULL END)"
                                 ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD Then
-                                    SearchCriteria = "(CASE WHEN " + _
+                                    GroupByValue = "(CASE WHEN " + _
                                         "(Len(Convert(varchar, [" & GetOutputColumnName & "])) >= 6) AND " + _
                                         "(Substring(Convert(varchar, [" & GetOutputColumnName & "]), 5, 2) BETWEEN '01' AND '" + String.Format("{0:00}", AccountsMonth) + "') " + _
                                         "THEN Convert(varchar, Convert(int, Left(Convert(varchar, [" + _
@@ -268,7 +268,7 @@ Partial Public Class frmList
                                         YY_LEN_MINUS_2 = "2"
                                     End If
 
-                                    SearchCriteria = "(CASE " + _
+                                    GroupByValue = "(CASE " + _
                                         "WHEN (Len([" + GetOutputColumnName + "]) >= " & YY_LEN & ") AND " + _
                                         "(Left([" + GetOutputColumnName + "], " & YY_LEN_MINUS_2 & ") = '00') AND " + _
                                         "(Substring([" + GetOutputColumnName + "], " & MM_START & ", 2) BETWEEN '01' AND '" + String.Format("{0:00}", AccountsMonth) + "') " + _
@@ -283,10 +283,10 @@ Partial Public Class frmList
                                         GetOutputColumnName + "], " & YY_LEN_MINUS_2 & ") ELSE [" + GetOutputColumnName + "] END)"
                                 End If
 
-                                If SearchCriteria <> "" Then
-                                    SelectStr += SearchCriteria + " AS [" + GetOutputColumnName + "]"
-                                    OutputCriteria.Add(GetOutputColumnName, SearchCriteria)
-                                    CountItemCount += 1
+                                If GroupByValue <> "" Then
+                                    SelectStr += GroupByValue + " AS [" + GetOutputColumnName + "]"
+                                    GroupByColumnDic.Add(GetOutputColumnName, GroupByValue)
+                                    GroupByItemCount += 1
                                 End If
                             ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_HALF Then
@@ -295,11 +295,11 @@ Partial Public Class frmList
                                 If AccountsMonth > 12 Then
                                     AccountsMonth -= 12
                                 End If
-                                Dim SearchCriteria As String = ""
+                                Dim GroupByValue As String = ""
 
                                 If OutputDataRow.Cells(COLUMN_USER_TYPE).Value Is Nothing OrElse _
                                     CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = "" Then
-                                    SearchCriteria = "(CASE WHEN DatePart(month, [" + GetOutputColumnName + "]) BETWEEN " + AccountsMonth.ToString + " AND " + _
+                                    GroupByValue = "(CASE WHEN DatePart(month, [" + GetOutputColumnName + "]) BETWEEN " + AccountsMonth.ToString + " AND " + _
                                         (AccountsMonth + 5).ToString + " THEN Convert(varchar, DatePart(year, [" + GetOutputColumnName + "])) + '/1H' WHEN DatePart(month, [" + _
                                         GetOutputColumnName + "]) BETWEEN " + (AccountsMonth + 6).ToString + " AND 12 THEN Convert(varchar, DatePart(year, [" + _
                                         GetOutputColumnName + "])) + '/2H' WHEN DatePart(month, [" + _
@@ -309,7 +309,7 @@ Partial Public Class frmList
                                         GetOutputColumnName + "]) - 1) + '/2H' ELSE NULL END)"
                                 ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD Then
-                                    SearchCriteria = "(CASE WHEN " + _
+                                    GroupByValue = "(CASE WHEN " + _
                                         "(Len(Convert(varchar, [" & GetOutputColumnName & "])) >= 6) AND " + _
                                         "(Substring(Convert(varchar, [" & GetOutputColumnName & "]), 5, 2) BETWEEN '" + String.Format("{0:00}", AccountsMonth) + "' AND '" + String.Format("{0:00}", (AccountsMonth + 5)) + "') " + _
                                         "THEN Left(Convert(varchar, [" + _
@@ -348,7 +348,7 @@ Partial Public Class frmList
                                         YY_LEN_MINUS_2 = "2"
                                     End If
 
-                                    SearchCriteria = "(CASE " + _
+                                    GroupByValue = "(CASE " + _
                                         "WHEN (Len([" + GetOutputColumnName + "]) >= " & YY_LEN & ") AND " + _
                                         "(Substring([" + GetOutputColumnName + "], " & MM_START & ", 2) BETWEEN '" + String.Format("{0:00}", AccountsMonth) + "' AND '" + String.Format("{0:00}", (AccountsMonth + 5)) + "') " + _
                                         "THEN Left([" + GetOutputColumnName + "], " & YY_LEN_MINUS_2 & ") + '/1H' " + _
@@ -374,10 +374,10 @@ Partial Public Class frmList
                                         "ELSE [" + GetOutputColumnName + "] END)"
                                 End If
 
-                                If SearchCriteria <> "" Then
-                                    SelectStr += SearchCriteria + " AS [" + GetOutputColumnName + "]"
-                                    OutputCriteria.Add(GetOutputColumnName, SearchCriteria)
-                                    CountItemCount += 1
+                                If GroupByValue <> "" Then
+                                    SelectStr += GroupByValue + " AS [" + GetOutputColumnName + "]"
+                                    GroupByColumnDic.Add(GetOutputColumnName, GroupByValue)
+                                    GroupByItemCount += 1
                                 End If
                             ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_QUARTER Then
@@ -386,11 +386,11 @@ Partial Public Class frmList
                                 If AccountsMonth > 12 Then
                                     AccountsMonth -= 12
                                 End If
-                                Dim SearchCriteria As String = ""
+                                Dim GroupByValue As String = ""
 
                                 If OutputDataRow.Cells(COLUMN_USER_TYPE).Value Is Nothing OrElse _
                                     CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = "" Then
-                                    SearchCriteria = "(CASE WHEN DatePart(month, [" + GetOutputColumnName + "]) BETWEEN " + AccountsMonth.ToString + " AND " + _
+                                    GroupByValue = "(CASE WHEN DatePart(month, [" + GetOutputColumnName + "]) BETWEEN " + AccountsMonth.ToString + " AND " + _
                                         (AccountsMonth + 2).ToString + " THEN Convert(varchar, DatePart(year, [" + GetOutputColumnName + "])) + '/1Q' WHEN DatePart(month, [" + _
                                         GetOutputColumnName + "]) BETWEEN " + (AccountsMonth + 3).ToString + " AND " + (AccountsMonth + 5).ToString + " THEN Convert(varchar, DatePart(year, [" + _
                                         GetOutputColumnName + "])) + '/2Q' WHEN DatePart(month, [" + _
@@ -407,7 +407,7 @@ Partial Public Class frmList
                                         GetOutputColumnName + "]) - 1) + '/4Q' ELSE NULL END)"
                                 ElseIf CType(OutputDataRow.Cells(COLUMN_USER_TYPE).Value, String) = _
                                     clsDataGridViewUserDateComboBoxCell.ITEM_YYYYMMDD Then
-                                    SearchCriteria = "(CASE WHEN " + _
+                                    GroupByValue = "(CASE WHEN " + _
                                         "(Len(Convert(varchar, [" & GetOutputColumnName & "])) >= 6) AND " + _
                                         "(Substring(Convert(varchar, [" & GetOutputColumnName & "]), 5, 2) BETWEEN '" + String.Format("{0:00}", AccountsMonth) + "' AND '" + String.Format("{0:00}", (AccountsMonth + 2)) + "') " + _
                                         "THEN Left(Convert(varchar, [" + _
@@ -463,7 +463,7 @@ Partial Public Class frmList
                                         YY_LEN_MINUS_2 = "2"
                                     End If
 
-                                    SearchCriteria = "(CASE " + _
+                                    GroupByValue = "(CASE " + _
                                         "WHEN (Len([" + GetOutputColumnName + "]) >= " & YY_LEN & ") AND " + _
                                         "(Substring([" + GetOutputColumnName + "], " & MM_START & ", 2) BETWEEN '" + String.Format("{0:00}", AccountsMonth) + "' AND '" + String.Format("{0:00}", (AccountsMonth + 2)) + "') " + _
                                         "THEN Left([" + GetOutputColumnName + "], " & YY_LEN_MINUS_2 & ") + '/1Q' " + _
@@ -511,10 +511,10 @@ Partial Public Class frmList
                                         "ELSE [" + GetOutputColumnName + "] END)"
                                 End If
 
-                                If SearchCriteria <> "" Then
-                                    SelectStr += SearchCriteria + " AS [" + GetOutputColumnName + "]"
-                                    OutputCriteria.Add(GetOutputColumnName, SearchCriteria)
-                                    CountItemCount += 1
+                                If GroupByValue <> "" Then
+                                    SelectStr += GroupByValue + " AS [" + GetOutputColumnName + "]"
+                                    GroupByColumnDic.Add(GetOutputColumnName, GroupByValue)
+                                    GroupByItemCount += 1
                                 End If
                             ElseIf CType(OutputDataRow.Cells(COLUMN_GROUP).Value, String) = _
                                 clsDataGridViewGroupByComboBoxCell.ITEM_GROUP_TOP Then
@@ -538,12 +538,12 @@ Partial Public Class frmList
                                     End With
                                     Exit Function
                                 End If
-                                Dim SearchCriteria As String = "Left(Convert(varchar, [" + _
+                                Dim GroupByValue As String = "Left(Convert(varchar, [" + _
                                      GetOutputColumnName + "]), " + _
                                      TopLength.ToString + ")"
-                                SelectStr += SearchCriteria + " AS [" + GetOutputColumnName + "]"
-                                OutputCriteria.Add(GetOutputColumnName, SearchCriteria)
-                                CountItemCount += 1
+                                SelectStr += GroupByValue + " AS [" + GetOutputColumnName + "]"
+                                GroupByColumnDic.Add(GetOutputColumnName, GroupByValue)
+                                GroupByItemCount += 1
                             Else
                                 If Me.ColumnDictionary.ContainsKey(GetOutputColumnName) AndAlso _
                                    Me.ColumnDictionary(GetOutputColumnName) = "datetime" Then
@@ -569,7 +569,7 @@ Partial Public Class frmList
                 Exit Function
             End If
 
-            If CountItemCount > 0 Then
+            If GroupByItemCount > 0 Then
                 '項目をグループ化して取得する場合は、TRUEのときに各項目の設定がされているかチェック
                 For Each OutputDataRow As DataGridViewRow In grdColumn.Rows
                     If OutputDataRow.Cells(COLUMN_CHECK).Value = True AndAlso _
@@ -610,7 +610,7 @@ Partial Public Class frmList
                 Dim SearchCondition As New System.Text.StringBuilder
                 For CheckDataRowNum As Integer = 0 To grdNarrowData.Rows.Count - 2
                     Dim SearchItems As New List(Of String)
-                    Dim MatchAllClear As Boolean = True
+                    Dim AllItemsEmpty As Boolean = True
                     For CheckDataColNum As Integer = 0 To grdNarrowData.Columns.Count - 1
                         If grdNarrowData.Rows(CheckDataRowNum). _
                                 Cells(CheckDataColNum).Value Is Nothing Then
@@ -636,12 +636,12 @@ Partial Public Class frmList
 
                             SearchItems.Add(SearchValue)
                             If SearchValue <> "" Then
-                                MatchAllClear = False
+                                AllItemsEmpty = False
                             End If
                         End If
                     Next
 
-                    If MatchAllClear = False Then
+                    If AllItemsEmpty = False Then
                         Dim ItemCondition As String = ""
                         For CheckDataColNum As Integer = 0 To grdNarrowData.Columns.Count - 1
                             If ItemCondition <> "" Then
@@ -699,24 +699,24 @@ Partial Public Class frmList
                 End If
             End If
 
-            For Each OutputCriteriaValue As String In OutputCriteria.Values
+            For Each GroupByColumnValue As String In GroupByColumnDic.Values
                 If GroupByStr <> "" Then
                     GroupByStr += ", "
                 End If
 
-                GroupByStr += OutputCriteriaValue
+                GroupByStr += GroupByColumnValue
             Next
 
             If Me.cmbSortColumn1.SelectedIndex > 0 Then
-                If OutputCriteria.Count > 0 AndAlso Not (OutputCriteria.ContainsKey(Me.cmbSortColumn1.Text)) Then
+                If GroupByColumnDic.Count > 0 AndAlso Not (GroupByColumnDic.ContainsKey(Me.cmbSortColumn1.Text)) Then
                     'GROUP BY指定時
                     MsgBox(My.Resources.Message.SORT1_NOT_GROUPBY, _
                            MsgBoxStyle.Information, My.Resources.FormParts.FORM_LIST_CAPTION)
                     Me.cmbSortColumn1.Focus()
                     Exit Function
                 Else
-                    If OutputCriteria.ContainsKey(Me.cmbSortColumn1.Text) Then
-                        OrderStr += OutputCriteria(Me.cmbSortColumn1.Text)
+                    If GroupByColumnDic.ContainsKey(Me.cmbSortColumn1.Text) Then
+                        OrderStr += GroupByColumnDic(Me.cmbSortColumn1.Text)
                     Else
                         OrderStr += "[" + Me.cmbSortColumn1.Text + "]"
                     End If
@@ -731,7 +731,7 @@ Partial Public Class frmList
                            MsgBoxStyle.Information, My.Resources.FormParts.FORM_LIST_CAPTION)
                     Me.cmbSortColumn2.Focus()
                     Exit Function
-                ElseIf OutputCriteria.Count > 0 AndAlso Not (OutputCriteria.ContainsKey(Me.cmbSortColumn2.Text)) Then
+                ElseIf GroupByColumnDic.Count > 0 AndAlso Not (GroupByColumnDic.ContainsKey(Me.cmbSortColumn2.Text)) Then
                     'GROUP BY指定時
                     MsgBox(My.Resources.Message.SORT2_NOT_GROUPBY, _
                            MsgBoxStyle.Information, My.Resources.FormParts.FORM_LIST_CAPTION)
@@ -741,8 +741,8 @@ Partial Public Class frmList
                     If OrderStr <> "" Then
                         OrderStr += ", "
                     End If
-                    If OutputCriteria.ContainsKey(Me.cmbSortColumn2.Text) Then
-                        OrderStr += OutputCriteria(Me.cmbSortColumn2.Text)
+                    If GroupByColumnDic.ContainsKey(Me.cmbSortColumn2.Text) Then
+                        OrderStr += GroupByColumnDic(Me.cmbSortColumn2.Text)
                     Else
                         OrderStr += "[" + Me.cmbSortColumn2.Text + "]"
                     End If
@@ -762,7 +762,7 @@ Partial Public Class frmList
                            MsgBoxStyle.Information, My.Resources.FormParts.FORM_LIST_CAPTION)
                     Me.cmbSortColumn3.Focus()
                     Exit Function
-                ElseIf OutputCriteria.Count > 0 AndAlso Not (OutputCriteria.ContainsKey(Me.cmbSortColumn3.Text)) Then
+                ElseIf GroupByColumnDic.Count > 0 AndAlso Not (GroupByColumnDic.ContainsKey(Me.cmbSortColumn3.Text)) Then
                     'GROUP BY指定時
                     MsgBox(My.Resources.Message.SORT3_NOT_GROUPBY, _
                            MsgBoxStyle.Information, My.Resources.FormParts.FORM_LIST_CAPTION)
@@ -772,8 +772,8 @@ Partial Public Class frmList
                     If OrderStr <> "" Then
                         OrderStr += ", "
                     End If
-                    If OutputCriteria.ContainsKey(Me.cmbSortColumn3.Text) Then
-                        OrderStr += OutputCriteria(Me.cmbSortColumn3.Text)
+                    If GroupByColumnDic.ContainsKey(Me.cmbSortColumn3.Text) Then
+                        OrderStr += GroupByColumnDic(Me.cmbSortColumn3.Text)
                     Else
                         OrderStr += "[" + Me.cmbSortColumn3.Text + "]"
                     End If

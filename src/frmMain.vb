@@ -526,19 +526,19 @@ Public Class frmMain
 
             ' The check box value goes to getDataCount on every table change. Toggling it takes
             ' effect the next time a table is selected.
-            Dim recodeCount As Integer = glbDB.getDataCount(dbInfo.ServerAddress, _
+            Dim recordCount As Integer = glbDB.getDataCount(dbInfo.ServerAddress, _
                                                             dbInfo.UserName, _
                                                             dbInfo.Password, _
                                                             dbInfo.DatabaseName, _
                                                             cmbTable.Text, _
                                                             chkRecordCountTableOnly.Checked)
             ' A negative count is shown as the unknown mark instead of a number.
-            If recodeCount < 0 Then
+            If recordCount < 0 Then
                 txtRecordCount.Text = My.Resources.FormParts.MARK_UNKNOWN
             Else
                 ' The format gives thousands separators and always at least one digit, e.g.
                 ' 1234567 shows as "1,234,567" and 0 shows as "0".
-                txtRecordCount.Text = String.Format("{0:#,##0}", (recodeCount))
+                txtRecordCount.Text = String.Format("{0:#,##0}", (recordCount))
             End If
         Catch ex As Exception
             MsgBox(My.Resources.Message.EXCEPTION_OCCURRED & _
@@ -684,19 +684,19 @@ Public Class frmMain
             End If
 
             Dim dbInfo As DBInfoStruct = glbServerDictionary.Item(cmbDatabase.Text)
-            Dim lstTableNAme As List(Of String) = glbDB.getTableNameList(dbInfo.ServerAddress, _
+            Dim lstTableName As List(Of String) = glbDB.getTableNameList(dbInfo.ServerAddress, _
                                                                           dbInfo.UserName, _
                                                                           dbInfo.Password, _
                                                                           dbInfo.DatabaseName, _
                                                                           dbInfo.TableNameList)
-            If lstTableNAme Is Nothing OrElse lstTableNAme.Count = 0 Then
+            If lstTableName Is Nothing OrElse lstTableName.Count = 0 Then
                 Return
             End If
 
             ' The placeholder is added only when tables were found, so index 0 is never a real
             ' table.
             cmbTable.Items.Add(My.Resources.FormParts.COMBO_TABLE_UNKNOWN)
-            For Each strTableName As String In lstTableNAme
+            For Each strTableName As String In lstTableName
                 cmbTable.Items.Add(strTableName)
             Next
             cmbTable.Enabled = True
