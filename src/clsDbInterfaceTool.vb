@@ -380,8 +380,8 @@ Public Class clsDbInterfaceTool
                     If myDataReader.HasRows Then
                         ' FileMode.Create replaces any existing file. Using closes it when a
                         ' row throws, too.
-                        Using myFileStram As New FileStream(argOutputFileName, FileMode.Create, FileAccess.Write)
-                            Dim myBinaryWriter As New BinaryWriter(myFileStram)
+                        Using myFileStream As New FileStream(argOutputFileName, FileMode.Create, FileAccess.Write)
+                            Dim myBinaryWriter As New BinaryWriter(myFileStream)
 
                             Do While myDataReader.Read
                                 ' A NULL value arrives as DBNull, and this cast throws on it.
@@ -390,7 +390,7 @@ Public Class clsDbInterfaceTool
                                 myBinaryWriter.Flush()
                             Loop
                             myBinaryWriter.Close()
-                            myFileStram.Close()
+                            myFileStream.Close()
                             myByteResult = True
                         End Using
                     End If
